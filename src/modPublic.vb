@@ -263,6 +263,13 @@ Public Module modPublic
 		[PMOutbox] = 3
 		[NotSpecified] = 4
 	End Enum
+	Enum enumReturnCode As Integer
+		[DataOK] = -5
+		[FunctionError] = 0
+		[MaxRetryAchieved] = -1
+		[InternalError] = -2
+		[APILimitReached] = -3
+	End Enum
 	Enum enumHTTPMethod As Integer
 		[httpGET] = 0
 		[httpPOST] = 1
