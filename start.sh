@@ -1,9 +1,17 @@
 #!/usr/bin/env bash
-# Builds if needed and starts the program under Mono.
+# Builds if needed, starts the service stand-in (stubs/ServiceStub) in the background on port
+# SERVICE_PORT (default 18080), runs the program under Mono with http_proxy pointed at it, and
+# stops the stand-in when the program ends.
 set -euo pipefail
 cd "$(dirname "$0")"
+port="${SERVICE_PORT:-18080}"
 exe=src/bin/Debug/prjFanhe2SP.exe
-[ -f "$exe" ] || dotnet build src/prjFanhe2SP.vbproj -nologo -v q
-export MONO_IOMAP=all
+stub=stubs/ServiceStub/bin/Debug/ServiceStub.exe
+[ -f "$exe" ] && [ -f "$stub" ] || dotnet build tests/prjFanhe2SP.Tests.vbproj -nologo -v q
+mono "$stub" "$port" &
+stub_pid=$!
+trap 'kill $stub_pid 2>/dev/null || true' EXIT
+sleep 1
+export MONO_IOMAP=all http_proxy="http://127.0.0.1:$port" PATH="$PWD/stubs:$PATH"
 cd "$(dirname "$exe")"
-exec mono prjFanhe2SP.exe
+mono prjFanhe2SP.exe

@@ -829,7 +829,7 @@ Module modAPI
             End If
             If ex.Response IsNot Nothing Then
                 Dim stmErr As IO.Stream = ex.Response.GetResponseStream()
-                stmErr.Position = 0
+                If stmErr.CanSeek Then stmErr.Position = 0
                 Return New objReturn(0, New IO.StreamReader(stmErr).ReadToEnd())
             End If
             Return New objReturn(0, String.Empty)
