@@ -4,6 +4,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build tests/prjFanhe2SP.Tests.vbproj -nologo -v q
 runner="$(dotnet nuget locals global-packages -l | sed 's/^[^:]*: *//')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-export MONO_IOMAP=all
-run() { mono "$runner" tests/bin/Debug/net48/prjFanhe2SP.Tests.dll -parallel none -noshadow "$@"; }
+export MONO_IOMAP=all PATH="$PWD/stubs:$PATH"
+cd tests/bin/Debug/net48
+run() { mono "$runner" prjFanhe2SP.Tests.dll -parallel none -noshadow "$@"; }
 if [ -n "${DISPLAY:-}" ]; then run "$@"; else xvfb-run -a -s "-screen 0 1024x768x24" bash -c "$(declare -f run); runner='$runner'; run $*"; fi

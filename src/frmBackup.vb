@@ -1252,7 +1252,7 @@ Public Class frmBackup
         Call File.WriteAllText(sOutputPath & "js\js.js", My.Resources.js_js)
 
         Call MsgBox("备份完成！导出的数据存放在" & vbCrLf & sOutputPath & vbCrLf & "按确定打开该文件夹，其中p1.html为第一页，以此类推。", vbOKOnly + vbInformation, "完成")
-        Call Process.Start("explorer.exe", sOutputPath)
+        Call Process.Start("explorer.exe", """" & sOutputPath.TrimEnd("\"c) & """")
     End Sub
 #End Region
 
