@@ -771,7 +771,7 @@ Public Class frmDataMan
 
     Private Sub btnOP_Remove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOP_Remove.Click
         If objList_OP.Items.Count > 0 Then
-            For Each lvi As ListViewItem In objList_OP.Items
+            For Each lvi As ListViewItem In objList_OP.Items.Cast(Of ListViewItem).ToArray()
                 If Not String.IsNullOrEmpty(lvi.Text) Then
                     objList_OP.Items.Remove(lvi)
                 End If
@@ -785,7 +785,7 @@ Public Class frmDataMan
     ''' </summary>
     Private Sub btnOP_RemoveAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOP_RemoveAll.Click
         If objList_OP.Items.Count > 0 Then
-            For Each lvi As ListViewItem In objList_OP.Items
+            For Each lvi As ListViewItem In objList_OP.Items.Cast(Of ListViewItem).ToArray()
                 If Not String.IsNullOrEmpty(lvi.SubItems(7).Text) Then
                     If lvi.SubItems(7).Text.EndsWith("成功") Then
                         objList_OP.Items.Remove(lvi)

@@ -553,7 +553,7 @@ Public Class frmFollowMan
     Private Sub btnOP_RemoveSelected_Click(sender As System.Object, e As System.EventArgs) Handles btnOP_RemoveSelected.Click
         If objList_OP.Items.Count > 0 Then
             Dim lviCheck As System.Windows.Forms.ListViewItem
-            For Each lviCheck In objList_OP.Items
+            For Each lviCheck In objList_OP.Items.Cast(Of ListViewItem).ToArray()
                 If Not String.IsNullOrEmpty(lviCheck.Text) Then objList_OP.Items.Remove(lviCheck)
             Next
         End If
@@ -562,7 +562,7 @@ Public Class frmFollowMan
     Private Sub btnOP_RemoveSuccess_Click(sender As System.Object, e As System.EventArgs) Handles btnOP_RemoveSuccess.Click
         If objList_OP.Items.Count > 0 Then
             Dim lviCheck As System.Windows.Forms.ListViewItem
-            For Each lviCheck In objList_OP.Items
+            For Each lviCheck In objList_OP.Items.Cast(Of ListViewItem).ToArray()
                 If Not String.IsNullOrEmpty(lviCheck.SubItems(5).Text) Then
                     ' Only rows whose result is exactly "成功" are removed.
                     Select Case lviCheck.SubItems(5).Text

@@ -3,12 +3,13 @@ Imports System.Threading
 
 ''' <summary>
 ''' Drives the program's forms in a test: pumps the UI thread until a condition holds, answers the
-''' message boxes (MsgBox) that the forms show, keeping their texts, and answers their file and
+''' message boxes (MsgBox) that the forms show, keeping their texts, the input boxes with InputAnswer, and their file and
 ''' folder dialogs in turn with the paths queued in FileAnswers.
 ''' </summary>
 Module UI
     Public Messages As New List(Of String)
     Public Answer As DialogResult = DialogResult.Yes
+    Public InputAnswer As String = ""
     Public FileAnswers As New Queue(Of KeyValuePair(Of CommonDialog, String))
     Private ReadOnly tmrAnswer As New System.Threading.Timer(AddressOf doAnswer, Nothing, 100, 100)
 
@@ -22,6 +23,13 @@ Module UI
                     Dim a As KeyValuePair(Of CommonDialog, String) = FileAnswers.Dequeue()
                     f.BeginInvoke(New MethodInvoker(Sub() doAnswerFile(f, a.Key, a.Value)))
                 End SyncLock
+            ElseIf f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox).Any() Then
+                ' An InputBox: answered with InputAnswer.
+                f.Tag = "answered"
+                f.BeginInvoke(New MethodInvoker(Sub()
+                                                    f.Controls.OfType(Of TextBox).First().Text = InputAnswer
+                                                    CType(f.AcceptButton, Button).PerformClick()
+                                                End Sub))
             ElseIf f.GetType().Name = "MessageBoxForm" Then
                 f.Tag = "answered"
                 SyncLock Messages

@@ -35,6 +35,7 @@ Module Program
     ReadOnly Tokens As New Dictionary(Of String, String)
     ReadOnly Hits As New Dictionary(Of String, Integer)
     Dim HourlyLimit As Integer
+    Dim LastRawId, LastMessageId As Long        ' ids are never given twice, deleted ones included
     Dim ResetAt As Date
     Dim Me_ As User
 
@@ -57,6 +58,8 @@ Module Program
             Messages.Add(New Message With {.Id = CLng(x.@id), .FromId = x.@from, .ToId = x.@to, .Text = x.Value,
                 .Created = Date.Parse(x.@at), .ReplyTo = x.@reply})
         Next
+        LastRawId = Statuses.Max(Function(x) x.RawId)
+        LastMessageId = Messages.Max(Function(x) x.Id)
         For Each x In seed.<fav> : Favs.Add({x.@user, x.@status}) : Next
         For Each x In seed.<follow> : Follows.Add(x.@from & ">" & x.@to) : Next
         For Each x In seed.<block> : Blocks.Add(x.@from & ">" & x.@to) : Next
@@ -168,12 +171,13 @@ Module Program
             Case "statuses/show.xml"
                 Return StatusXml(FindStatus(q.GetValueOrDefault("id")))
             Case "statuses/update.xml"
-                Dim s As New Status With {.RawId = Statuses.Max(Function(x) x.RawId) + 1, .UserId = Me_.Id, .Text = q.GetValueOrDefault("status"),
+                Dim s As New Status With {.RawId = LastRawId + 1, .UserId = Me_.Id, .Text = q.GetValueOrDefault("status"),
                     .Source = "API", .Created = Now.ToUniversalTime(), .ReplyTo = q.GetValueOrDefault("in_reply_to_status_id"), .RepostOf = q.GetValueOrDefault("repost_status_id")}
                 If String.IsNullOrEmpty(s.Text) Then Throw Fail(400, "消息内容不能为空")
                 If Not String.IsNullOrEmpty(s.ReplyTo) Then FindStatus(s.ReplyTo)
                 If Not String.IsNullOrEmpty(s.RepostOf) Then FindStatus(s.RepostOf)
                 s.Id = "s-" & Hex(s.RawId).ToLower()
+                LastRawId = s.RawId
                 Statuses.Add(s)
                 Return StatusXml(s)
             Case "statuses/destroy.xml"
@@ -216,10 +220,11 @@ Module Program
                 Return <direct-messages><%= Messages.Where(Function(m) If(bInbox, m.ToId, m.FromId) = Me_.Id).OrderByDescending(Function(m) m.Id).
                                             Skip((iPage - 1) * iCount).Take(iCount).Select(Function(m) MessageXml(m, True)) %></direct-messages>
             Case "direct_messages/new.xml"
-                Dim m As New Message With {.Id = Messages.Select(Function(x) x.Id).DefaultIfEmpty(0).Max() + 1, .FromId = Me_.Id,
+                Dim m As New Message With {.Id = LastMessageId + 1, .FromId = Me_.Id,
                     .ToId = FindUser(q.GetValueOrDefault("user")).Id, .Text = q.GetValueOrDefault("text"), .Created = Now.ToUniversalTime(), .ReplyTo = q.GetValueOrDefault("in_reply_to_id")}
                 If String.IsNullOrEmpty(m.Text) Then Throw Fail(400, "私信内容不能为空")
                 If Blocks.Contains(m.ToId & ">" & m.FromId) Then Throw Fail(403, "对方已将你拉黑")
+                LastMessageId = m.Id
                 Messages.Add(m)
                 Return MessageXml(m, True)
             Case "direct_messages/destroy.xml"
