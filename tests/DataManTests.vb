@@ -1,29 +1,14 @@
 Imports System.Reflection
 
 Public Class DataManTests
-    Implements IDisposable
-
-    Private Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-    Private ReadOnly f As frmDataMan
-
-    Public Sub New()
-        Service.SignIn()
-        UI.Reset()
-        f = New frmDataMan
-        f.Show()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        f.Dispose()
-        Service.StopService()
-    End Sub
+    Inherits FormTests(Of frmDataMan)
 
     Private Function Data() As ListViewNF
-        Return GetType(frmDataMan).GetProperty("objList_Data", flags).GetValue(f)
+        Return List("objList_Data")
     End Function
 
     Private Function Ops() As ListViewNF
-        Return GetType(frmDataMan).GetProperty("objList_OP", flags).GetValue(f)
+        Return List("objList_OP")
     End Function
 
     Private Function Column(lv As ListView, i As Integer) As String()
@@ -32,7 +17,7 @@ Public Class DataManTests
 
     ''' <summary>Raises one of the form's mouse handlers as a click of the given button there.</summary>
     Private Sub Mouse(sHandler As String, sender As Object, b As MouseButtons, Optional p As Point = Nothing)
-        GetType(frmDataMan).GetMethod(sHandler, flags).Invoke(f, {sender, New MouseEventArgs(b, If(b = MouseButtons.Middle, 1, 2), p.X, p.Y, 0)})
+        Raise(sHandler, sender, New MouseEventArgs(b, If(b = MouseButtons.Middle, 1, 2), p.X, p.Y, 0))
     End Sub
 
     Private Sub Run(w As ComponentModel.BackgroundWorker, Optional act As Action = Nothing)

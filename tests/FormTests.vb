@@ -1,0 +1,34 @@
+Imports System.Reflection
+
+''' <summary>
+''' A test class around one tool window: signs in against a fresh service stand-in, shows a new
+''' form, and disposes both afterwards.
+''' </summary>
+Public MustInherit Class FormTests(Of T As {Form, New})
+    Implements IDisposable
+
+    Protected Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    Protected ReadOnly f As T
+
+    Protected Sub New()
+        Service.SignIn()
+        UI.Reset()
+        f = New T
+        f.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        f.Dispose()
+        Service.StopService()
+    End Sub
+
+    ''' <summary>One of the form's private list views.</summary>
+    Friend Function List(sName As String) As ListViewNF
+        Return GetType(T).GetProperty(sName, flags).GetValue(f)
+    End Function
+
+    ''' <summary>Calls one of the form's private handlers.</summary>
+    Protected Sub Raise(sHandler As String, ParamArray args() As Object)
+        GetType(T).GetMethod(sHandler, flags).Invoke(f, args)
+    End Sub
+End Class
