@@ -189,10 +189,10 @@ Public Class frmUserDetail
             ' The stream is not closed, because Image.FromStream needs it open for as long as the
             ' image is used.
             ms = New IO.MemoryStream(bDat)
-            imgAvatar.Image = Image.FromStream(ms)
+            imgAvatar.Invoke(Sub() imgAvatar.Image = Image.FromStream(ms))
             WC.Dispose()
         Catch
-            imgAvatar.Image = My.Resources.no_avatar
+            imgAvatar.Invoke(Sub() imgAvatar.Image = My.Resources.no_avatar)
         End Try
     End Sub
 End Class

@@ -194,6 +194,9 @@ Public Class FollowManTests
         tmr.Start()
         SelectOnly("alice")
         Raise("objList_Data_DoubleClick", List("objList_Data"), EventArgs.Empty)
+        ' A closed dialog is not disposed; left to the finalizer, Mono's Form.Dispose(False) would
+        ' touch its owner from the finalizer thread.
+        d.Dispose()
         Assert.True(bAvatar)
         Assert.Equal({"爱丽丝", "alice", "女", "2 个", "5 条", "1992年02月29日", "北京", "http://example.com/alice"},
                      {d.lblName.Text, d.lblValue1.Text, d.lblValue2.Text, d.lblValue3.Text, d.lblValue5.Text, d.lblValue7.Text, d.lblValue8.Text, d.lblValue9.Text})
@@ -219,6 +222,7 @@ Public Class FollowManTests
         tmr.Start()
         SelectOnly("bob")
         Raise("objList_Data_DoubleClick", List("objList_Data"), EventArgs.Empty)
+        d.Dispose()
         Assert.Equal(Color.White.ToArgb(), c.ToArgb())
     End Sub
 End Class

@@ -18,6 +18,9 @@ Module Service
         proc = Process.Start(psi)
         proc.StandardOutput.ReadLine()
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & iPort & "/")
+        ' A loaded machine may answer slower than the program's 3 seconds; a retried call would
+        ' count twice against the quota.
+        modPublic.iSYS_HTTPTimeOut = 30
     End Sub
 
     ''' <summary>Starts a fresh stand-in and signs in as its seed user, as frmLogin does.</summary>
