@@ -57,4 +57,28 @@ Public Class AccountTests
         Assert.Equal(1, modAPI.doAPI_VerifyCredentials().iCode)
         Assert.Equal({"新名字", "杭州 西湖", "http://example.org/me", "新的简介"}, {modPublic.sCU_Name, modPublic.sCU_Location, modPublic.sCU_URL, modPublic.sCU_Desc})
     End Sub
+
+    <Fact>
+    Public Sub ToolWindowsOpenFromTheMainWindowAndCloseBackToIt()
+        Service.SignIn()
+        UI.Reset()
+        Dim m As frmMain = Global.prjFanhe2_SP.My.MyProject.Forms.frmMain
+        m.Show()
+        m.btnFunc_DataManage.PerformClick()
+        Dim d As frmDataMan = Global.prjFanhe2_SP.My.MyProject.Forms.frmDataMan
+        Assert.False(m.Visible)
+        Assert.True(d.Visible)
+        ' Refused while its work runs.
+        Dim fWorking = GetType(frmDataMan).GetField("bIsWorking", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        fWorking.SetValue(d, True)
+        d.Close()
+        UI.Pump(Function() UI.LastMessage() <> "")
+        Assert.StartsWith("正在进行操作", UI.LastMessage())
+        Assert.True(d.Visible)
+        fWorking.SetValue(d, False)
+        d.Close()
+        Assert.True(d.IsDisposed)
+        Assert.True(m.Visible)
+        m.Hide()
+    End Sub
 End Class
