@@ -99,6 +99,11 @@ Public Class DataManTests
     Public Sub QueuedOperationsRunAgainstTheService()
         LoadStatuses()
         Dim lv As ListViewNF = Data()
+        ' A click on the √ header ticks all rows while one is unticked, then unticks all.
+        Raise("objList_Data_ColumnClick", lv, New ColumnClickEventArgs(0))
+        Assert.All(Column(lv, 0), Sub(s) Assert.Equal("√", s))
+        Raise("objList_Data_ColumnClick", lv, New ColumnClickEventArgs(0))
+        Assert.All(Column(lv, 0), Sub(s) Assert.Equal("", s))
         ' A click in the √ column ticks one row; a click on another cell copies it.
         lv.Items(0).Selected = True
         Mouse("objList_Data_MouseUp", lv, MouseButtons.Left, lv.Items(0).SubItems(0).Bounds.Location + New Size(2, 2))
