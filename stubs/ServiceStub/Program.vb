@@ -127,7 +127,9 @@ Module Program
         Dim h = ParseParams(Regex.Replace(If(req.Headers("Authorization"), ""), "^OAuth ", "").Replace(",", "&"), True)
 
         If req.Url.Host.StartsWith("img.") Then
-            If Not Regex.IsMatch(sPath, "^(s0|l0)/[^/]+\.jpg$|^photo/s-[0-9a-f]+\.jpg$|^bg\.png$") Then Throw Fail(404, "没有这个图片")
+            Dim m As Match = Regex.Match(sPath, "^(?:(?:s0|l0)/(?<user>[^/]+)|photo/(?<status>s-[0-9a-f]+))\.jpg$|^bg\.png$")
+            If Not m.Success OrElse (m.Groups("user").Success AndAlso Not Users.ContainsKey(m.Groups("user").Value)) OrElse
+               (m.Groups("status").Success AndAlso Not Statuses.Any(Function(x) x.Photo AndAlso x.Id = m.Groups("status").Value)) Then Throw Fail(404, "没有这个图片")
             Return IO.File.ReadAllBytes(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "image.png"))
         End If
         If sPath = "oauth/access_token" Then
