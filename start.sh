@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Builds if needed, starts the service stand-in (stubs/ServiceStub) in the background on port
+# Builds (incrementally), starts the service stand-in (stubs/ServiceStub) in the background on port
 # SERVICE_PORT (default 18080), runs the program under Mono with http_proxy pointed at it, and
 # stops the stand-in when the program ends.
 set -euo pipefail
@@ -7,7 +7,8 @@ cd "$(dirname "$0")"
 port="${SERVICE_PORT:-18080}"
 exe=src/bin/Debug/prjFanhe2SP.exe
 stub=stubs/ServiceStub/bin/Debug/ServiceStub.exe
-[ -f "$exe" ] && [ -f "$stub" ] || dotnet build tests/prjFanhe2SP.Tests.vbproj -nologo -v q
+dotnet build src/prjFanhe2SP.vbproj -nologo -v q
+dotnet build stubs/ServiceStub/ServiceStub.vbproj -nologo -v q
 mono "$stub" "$port" &
 stub_pid=$!
 trap 'kill $stub_pid 2>/dev/null || true' EXIT
