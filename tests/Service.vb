@@ -8,7 +8,7 @@ Module Service
     Private proc As Process
 
     Public Sub Start(Optional iHourlyLimit As Integer = 1500)
-        If proc IsNot Nothing AndAlso Not proc.HasExited Then proc.Kill() : proc.WaitForExit()
+        StopService()
         Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
         l.Start()
         Dim iPort As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
@@ -31,6 +31,8 @@ Module Service
     End Sub
 
     Public Sub StopService()
-        If proc IsNot Nothing AndAlso Not proc.HasExited Then proc.Kill()
+        If proc Is Nothing OrElse proc.HasExited Then Exit Sub
+        proc.Kill()
+        proc.WaitForExit()
     End Sub
 End Module
