@@ -14,7 +14,13 @@ Module UI
     Private ReadOnly tmrAnswer As New System.Threading.Timer(AddressOf doAnswer, Nothing, 100, 100)
 
     Private Sub doAnswer(state As Object)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+        Dim forms As Form()
+        Try
+            forms = Application.OpenForms.Cast(Of Form).ToArray()
+        Catch ex As InvalidOperationException
+            Exit Sub ' the UI thread changed the list meanwhile: next tick
+        End Try
+        For Each f As Form In forms
             If f.Tag IsNot Nothing Then Continue For
             If f.GetType().Name = "DialogForm" AndAlso f.Visible Then
                 SyncLock FileAnswers
