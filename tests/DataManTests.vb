@@ -11,10 +11,6 @@ Public Class DataManTests
         Return List("objList_OP")
     End Function
 
-    Private Function Column(lv As ListView, i As Integer) As String()
-        Return lv.Items.Cast(Of ListViewItem).Select(Function(l) l.SubItems(i).Text).ToArray()
-    End Function
-
     ''' <summary>Raises one of the form's mouse handlers as a click of the given button there.</summary>
     Private Sub Mouse(sHandler As String, sender As Object, b As MouseButtons, Optional p As Point = Nothing)
         Raise(sHandler, sender, New MouseEventArgs(b, If(b = MouseButtons.Middle, 1, 2), p.X, p.Y, 0))

@@ -3,8 +3,8 @@ Imports System.Reflection
 Public Class FollowManTests
     Inherits FormTests(Of frmFollowMan)
 
-    Private Function Column(sList As String, i As Integer) As String()
-        Return List(sList).Items.Cast(Of ListViewItem).Select(Function(l) l.SubItems(i).Text).ToArray()
+    Private Overloads Function Column(sList As String, i As Integer) As String()
+        Return Column(List(sList), i)
     End Function
 
     Private Function Row(sId As String) As ListViewItem

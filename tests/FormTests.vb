@@ -27,6 +27,11 @@ Public MustInherit Class FormTests(Of T As {Form, New})
         Return GetType(T).GetProperty(sName, flags).GetValue(f)
     End Function
 
+    ''' <summary>The texts of one column of a list view, row by row.</summary>
+    Protected Function Column(lv As ListView, i As Integer) As String()
+        Return lv.Items.Cast(Of ListViewItem).Select(Function(l) l.SubItems(i).Text).ToArray()
+    End Function
+
     ''' <summary>Calls one of the form's private handlers.</summary>
     Protected Sub Raise(sHandler As String, ParamArray args() As Object)
         GetType(T).GetMethod(sHandler, flags).Invoke(f, args)

@@ -3,8 +3,8 @@ Imports System.Reflection
 Public Class SearchTests
     Inherits FormTests(Of frmSearch)
 
-    Private Function Column(i As Integer) As String()
-        Return List("objList").Items.Cast(Of ListViewItem).Select(Function(l) l.SubItems(i).Text).ToArray()
+    Private Overloads Function Column(i As Integer) As String()
+        Return Column(List("objList"), i)
     End Function
 
     Private Sub Search(opt As RadioButton, sInclude As String, Optional sExact As String = "", Optional sExclude As String = "")
