@@ -189,7 +189,7 @@ Public Class frmBackup
         With Me.objStatusBar
             .SizingGrip = False
             .AutoSize = False
-            .BackColor = Color.Empty
+            .ResetBackColor()
         End With
 
         'Update status

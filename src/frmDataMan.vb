@@ -973,7 +973,7 @@ Public Class frmDataMan
         With objStatusBar
             .SizingGrip = False
             .AutoSize = False
-            .BackColor = Color.Empty
+            .ResetBackColor()
         End With
 
         doUpdateStatus("就绪")

@@ -185,7 +185,7 @@ Public Class frmFollowMan
         With objStatusBar
             .SizingGrip = False
             .AutoSize = False
-            .BackColor = Color.Empty
+            .ResetBackColor()
         End With
 
         '（8）其它初始化项目

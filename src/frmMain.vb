@@ -137,7 +137,7 @@ Public Class frmMain
         Call modPublic.doSYS_MakeAllControls_Transparent(Me)
         ' This must follow the transparency pass, which would otherwise set the status bar's
         ' colour.
-        Me.objStatusBar.BackColor = Color.Empty
+        Me.objStatusBar.ResetBackColor()
 
     End Sub
 

@@ -47,7 +47,7 @@ Public Class frmProfile
         'Set up Status Bar
         With Me.objStatusBar
             .SizingGrip = False
-            .BackColor = Color.Empty
+            .ResetBackColor()
         End With
 
         'Update status

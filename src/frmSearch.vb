@@ -161,7 +161,7 @@ Public Class frmSearch
         Me.lblAPI.Text = doSYS_GenerateAPIInfo()
 
         With Me.objStatusBar
-            .BackColor = Color.Empty
+            .ResetBackColor()
             .SizingGrip = False
         End With
 
