@@ -51,12 +51,12 @@ Public Class frmBackup
         If String.IsNullOrEmpty(Me.sLastOutputFN) Then
             Call MsgBox("您尚未进行备份操作，请在完成一次备份后使用本功能。", vbOKOnly + vbInformation, "提示")
         Else
-            Call Me.doExportData()
+            Call Me.doExportData(False)
         End If
     End Sub
 
     Private Sub mnuExport_ExportSaved_Click(sender As Object, e As EventArgs) Handles mnuExport_ExportSaved.Click
-        Call Me.doExportData()
+        Call Me.doExportData(True)
     End Sub
 
     Private Sub optDataType_Status_CheckedChanged(sender As Object, e As EventArgs) Handles optDataType_Status.CheckedChanged
@@ -677,7 +677,7 @@ Public Class frmBackup
 #End Region
 
 #Region "Export data"
-    Private Sub doExportData()
+    Private Sub doExportData(bSaved As Boolean)
         Dim eType As enumBackupExportType
         If Me.optExport_TXT.Checked Then eType = enumBackupExportType.TXT
         If Me.optExport_HTML.Checked Then eType = enumBackupExportType.HTML
@@ -685,7 +685,7 @@ Public Class frmBackup
         If Me.optExport_JSON.Checked Then eType = enumBackupExportType.JSON
 
         Dim objResult As DialogResult
-        If String.IsNullOrEmpty(Me.sLastOutputFN) Then
+        If bSaved Then
             With Me.cmdOpenFile
                 .Title = "选择已保存的的备份文件"
                 .InitialDirectory = sSYS_AppPath
@@ -870,7 +870,7 @@ Public Class frmBackup
                 .Append("给" & xN_IRT.Attributes("name").InnerText & "的回复")
 
                 xN_IRT = xN.SelectSingleNode("in_reply_to_data")
-                If Not xN_IRT Is Nothing And bIsStatus Then
+                If Not xN_IRT Is Nothing And bIsStatus And Me.optSettings_ExportIRTOriginal.Checked Then
                     .Append(vbCrLf)
                     .Append(vbTab & "原消息：")
                     .Append(vbCrLf)
@@ -884,7 +884,7 @@ Public Class frmBackup
                 .Append("转自" & xN.SelectSingleNode("repost").Attributes("name").InnerText)
 
                 xN_PRT = xN.SelectSingleNode("repost_data")
-                If Not xN_PRT Is Nothing Then
+                If Not xN_PRT Is Nothing And Me.optSettings_ExportRepostOriginal.Checked Then
                     .Append(vbCrLf)
                     .Append(vbTab & "原始消息：")
                     .Append(vbCrLf)
@@ -976,7 +976,7 @@ Public Class frmBackup
                     sText = sText.Replace("{$status_irt_suffix}", "的回复")
 
                     xN_Temp = xN.SelectSingleNode("in_reply_to_data")
-                    If Not xN_Temp Is Nothing Then
+                    If Not xN_Temp Is Nothing And Me.optSettings_ExportIRTOriginal.Checked Then
                         sText = sText.Replace("{$status_irt_rawid}", xN_Temp.Attributes("rawid").InnerText)
                         sOutput.Append(sText)
                         sOutput.Append(Me.doExportData_MakeHTMLOutput_IRTbox_Status(x, xN_Temp, sOutputPath))
@@ -995,7 +995,7 @@ Public Class frmBackup
                     sText = sText.Replace("{$status_irt_suffix}", "")
 
                     xN_Temp = xN.SelectSingleNode("repost_data")
-                    If Not xN_Temp Is Nothing Then
+                    If Not xN_Temp Is Nothing And Me.optSettings_ExportRepostOriginal.Checked Then
                         sText = sText.Replace("{$status_irt_rawid}", xN_Temp.Attributes("rawid").InnerText)
                         sOutput.Append(sText)
                         sOutput.Append(Me.doExportData_MakeHTMLOutput_IRTbox_Status(x, xN_Temp, sOutputPath))

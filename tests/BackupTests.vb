@@ -125,6 +125,7 @@ Public Class BackupTests
         Dim f As New frmBackup
         f.Show()
         Backup(f)
+        Dim sStatusBackup As String = LastOutput(f)
 
         Assert.StartsWith("导出成功", Export(f, f.optExport_TXT, f.mnuExport_ExportCurrent, f.cmdSaveFile, sDir & "/s.txt"))
         Dim sText As String = File.ReadAllText(sDir & "/s.txt")
@@ -146,6 +147,8 @@ Public Class BackupTests
             Assert.True(File.Exists(sOut & "/" & sFile), sFile)
         Next
         Assert.Contains("triggerIRTbox", File.ReadAllText(sOut & "/js/js.js"))
+        Assert.Contains("$.fn.LoadImage", File.ReadAllText(sOut & "/js/js.js"))
+        Assert.Contains("irtbox", File.ReadAllText(sOut & "/p1.html"))
         UI.Pump(Function() File.Exists(sLog))
         Assert.Equal(sOut, File.ReadAllText(sLog).Trim())
 
@@ -157,6 +160,23 @@ Public Class BackupTests
         Assert.Contains("回复原消息：你好，最近怎么样？", File.ReadAllText(sDir & "/dm.txt"))
         Assert.StartsWith("备份完成", Export(f, f.optExport_HTML, f.mnuExport_ExportCurrent, f.cmdFolder, sDir & "/dm"))
         Assert.Contains("挺好的，谢谢！", File.ReadAllText(Directory.GetDirectories(sDir & "/dm").Single() & "/p1.html"))
+
+        ' After that backup, 导出已保存的备份 still asks for the file: here the status backup, exported
+        ' with both 导出…源消息 options off, so the originals give way to the plain reply/repost line.
+        f.optSettings_ExportIRTOriginal.Checked = False
+        f.optSettings_ExportRepostOriginal.Checked = False
+        Assert.StartsWith("导出成功", Export(f, f.optExport_TXT, f.mnuExport_ExportSaved, f.cmdOpenFile, sStatusBackup, f.cmdSaveFile, sDir & "/off.txt"))
+        sText = File.ReadAllText(sDir & "/off.txt")
+        Assert.Contains("测试员（tester）的饭否消息备份", sText)
+        Assert.Contains("的回复", sText)
+        Assert.Contains("转自", sText)
+        Assert.DoesNotContain("原消息：", sText)
+        Assert.DoesNotContain("原始消息：", sText)
+        Assert.StartsWith("备份完成", Export(f, f.optExport_HTML, f.mnuExport_ExportSaved, f.cmdOpenFile, sStatusBackup, f.cmdFolder, sDir & "/off"))
+        Dim sPage As String = File.ReadAllText(Directory.GetDirectories(sDir & "/off").Single() & "/p1.html")
+        Assert.Contains("的回复", sPage)
+        Assert.Contains("转发自", sPage)
+        Assert.DoesNotContain("irtbox", sPage)
         f.Dispose()
     End Sub
 

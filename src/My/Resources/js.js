@@ -3,3 +3,20 @@
 function triggerIRTbox(rawid) {
     $('#irtbox' + rawid).toggle();
 }
+
+// The ready handler of each page calls $('#statusphoto img').LoadImage(true, 320, 240, ''): once
+// each image has loaded, it is scaled down, when scaling is on, to fit width x height keeping its
+// proportions. loadpic (a picture to show while loading) is passed empty and not used here.
+$.fn.LoadImage = function (scaling, width, height, loadpic) {
+    return this.each(function () {
+        var img = this;
+        function fit() {
+            var r = Math.min(width / img.naturalWidth, height / img.naturalHeight, 1);
+            if (scaling && r > 0) {
+                img.width = Math.round(img.naturalWidth * r);
+                img.height = Math.round(img.naturalHeight * r);
+            }
+        }
+        if (img.complete) fit(); else $(img).on('load', fit);
+    });
+};
