@@ -65,6 +65,14 @@ Public Class SearchTests
         lvi.Selected = True
         Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Raise("objList_MouseDoubleClick", lv, New MouseEventArgs(MouseButtons.Left, 2, lvi.SubItems(2).Bounds.X + 2, lvi.SubItems(2).Bounds.Y + 2, 0)))
         Assert.IsType(Of ComponentModel.Win32Exception)(ex.InnerException)
+
+        ' The range is in the days the list shows (UTC+8): 21:20 UTC on the 1st is the 2nd, 23:54 UTC
+        ' on the 2nd is the 3rd.
+        f.txtDateRange_From.Value = New Date(2025, 1, 2)
+        f.txtDateRange_To.Value = New Date(2025, 1, 2)
+        f.txtSearchIn_SpecifiedUID.Text = "alice"
+        Search(f.optSearchIn_SpecifiedUID, "")
+        Assert.Equal({"饭盒真好用", "今天天气不错，去喝咖啡"}, Column(2))
     End Sub
 
     <Fact>

@@ -325,7 +325,8 @@ Module Program
         Return Favs.Any(Function(f) f(0) = Me_.Id AndAlso f(1) = s.Id)
     End Function
 
-    ''' <summary>Plain words must all occur, "a phrase" must occur, -word must not, since:/until: bound the date.</summary>
+    ''' <summary>Plain words must all occur, "a phrase" must occur, -word must not, since:/until: bound the date, a day of the
+    ''' service's zone (UTC+8), in which the program shows the times.</summary>
     Function Search(found As IEnumerable(Of Status), sQuery As String) As IEnumerable(Of Status)
         For Each m As Match In Regex.Matches(If(sQuery, ""), """([^""]*)""|(\S+)")
             Dim sTerm As String = If(m.Groups(1).Success, m.Groups(1).Value, m.Groups(2).Value)
@@ -334,9 +335,9 @@ Module Program
             ElseIf sTerm.StartsWith("-") AndAlso sTerm.Length > 1 Then
                 found = found.Where(Function(s) Not s.Text.Contains(sTerm.Substring(1)))
             ElseIf sTerm.StartsWith("since:") Then
-                found = found.Where(Function(s) s.Created >= Date.Parse(sTerm.Substring(6)))
+                found = found.Where(Function(s) s.Created.AddHours(8) >= Date.Parse(sTerm.Substring(6)))
             ElseIf sTerm.StartsWith("until:") Then
-                found = found.Where(Function(s) s.Created < Date.Parse(sTerm.Substring(6)).AddDays(1))
+                found = found.Where(Function(s) s.Created.AddHours(8) < Date.Parse(sTerm.Substring(6)).AddDays(1))
             Else
                 found = found.Where(Function(s) s.Text.Contains(sTerm))
             End If
