@@ -4,9 +4,9 @@ function triggerIRTbox(rawid) {
     $('#irtbox' + rawid).toggle();
 }
 
-// The ready handler of each page calls $('#statusphoto img').LoadImage(true, 320, 240, ''): once
-// each image has loaded, it is scaled down, when scaling is on, to fit width x height keeping its
-// proportions. loadpic (a picture to show while loading) is passed empty and not used here.
+// The ready handler of each page calls .LoadImage(true, 320, 240, '') on the status photo's images:
+// once each image has loaded, it is scaled down, when scaling is on, to fit width x height keeping
+// its proportions. loadpic (a picture to show while loading) is passed empty and not used here.
 $.fn.LoadImage = function (scaling, width, height, loadpic) {
     return this.each(function () {
         var img = this;
