@@ -24,7 +24,9 @@ Module UI
             If f.Tag IsNot Nothing Then Continue For
             If f.GetType().Name = "DialogForm" AndAlso f.Visible Then
                 SyncLock FileAnswers
-                    If FileAnswers.Count = 0 Then Continue For
+                    ' Only the dialog that the next answer is for: a dialog still closing stays visible.
+                    If FileAnswers.Count = 0 OrElse FileAnswers.Peek().Key IsNot
+                        f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f) Then Continue For
                     f.Tag = "answered"
                     Dim a As KeyValuePair(Of CommonDialog, String) = FileAnswers.Dequeue()
                     f.BeginInvoke(New MethodInvoker(Sub() doAnswerFile(f, a.Key, a.Value)))
