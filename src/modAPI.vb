@@ -511,7 +511,7 @@ Module modAPI
     ''' <returns>objFFStatus的Arraylist</returns>
     ''' <remarks></remarks>
     Public Function doAPI_SearchPublicTimeLine(ByVal sSearchStr As String, Optional ByVal sLastStatusID As String = "")
-        Dim oRtn As objReturn = doAPI_BF_GET("search/public_timeline.xml?count=60&q=" & sSearchStr & IIf(Not String.IsNullOrEmpty(sLastStatusID), "&max_id=" & sLastStatusID, ""))
+        Dim oRtn As objReturn = doAPI_BF_GET("search/public_timeline.xml?count=60&q=" & doAPI_AF_UrlEncode(sSearchStr) & IIf(Not String.IsNullOrEmpty(sLastStatusID), "&max_id=" & sLastStatusID, ""))
         Select Case oRtn.iCode
             Case 1
                 Return doAPI_LoadStatus(String.Empty, 0, 0, oRtn.sText)
@@ -529,7 +529,7 @@ Module modAPI
     ''' <returns>objFFStatus的Arraylist</returns>
     ''' <remarks></remarks>
     Public Function doAPI_SearchUserTimeLine(ByVal sUID As String, ByVal sSearchStr As String, Optional ByVal sLastStatusID As String = "")
-        Dim oRtn As objReturn = doAPI_BF_GET("search/user_timeline.xml?count=60&id=" & sUID & "&q=" & sSearchStr & IIf(Not String.IsNullOrEmpty(sLastStatusID), "&max_id=" & sLastStatusID, ""))
+        Dim oRtn As objReturn = doAPI_BF_GET("search/user_timeline.xml?count=60&id=" & doAPI_AF_UrlEncode(sUID) & "&q=" & doAPI_AF_UrlEncode(sSearchStr) & IIf(Not String.IsNullOrEmpty(sLastStatusID), "&max_id=" & sLastStatusID, ""))
         Select Case oRtn.iCode
             Case 1
                 Return doAPI_LoadStatus(String.Empty, 0, 0, oRtn.sText)
@@ -581,7 +581,7 @@ Module modAPI
     ''' <remarks></remarks>
     Public Function doAPI_PostStatus(ByVal sStatusContent As String, _
                                      Optional ByVal sIRTID As String = "", Optional ByVal sRepostID As String = "") As objReturn
-        Return doAPI_BF_POST("/statuses/update.xml", enumHTTPContentType.WWWFormURLEncoded, "status=" & sStatusContent & IIf(Not String.IsNullOrEmpty(sIRTID), "&in_reply_to_status_id=" & sIRTID, "") & IIf(Not String.IsNullOrEmpty(sRepostID), "&repost_status_id=" & sRepostID, ""))
+        Return doAPI_BF_POST("/statuses/update.xml", enumHTTPContentType.WWWFormURLEncoded, "status=" & doAPI_AF_UrlEncode(sStatusContent) & IIf(Not String.IsNullOrEmpty(sIRTID), "&in_reply_to_status_id=" & sIRTID, "") & IIf(Not String.IsNullOrEmpty(sRepostID), "&repost_status_id=" & sRepostID, ""))
     End Function
 
     ''' <summary>
@@ -594,7 +594,7 @@ Module modAPI
     ''' <remarks></remarks>
     Public Function doAPI_PostPM(ByVal sPMtoUser As String, ByVal sPMContent As String, _
                                  Optional ByVal sIRTID As String = "") As objReturn
-        Return doAPI_BF_POST("/direct_messages/new.xml", enumHTTPContentType.WWWFormURLEncoded, "user=" & sPMtoUser & "&text=" & sPMContent & IIf(String.IsNullOrEmpty(sIRTID), "", "&in_reply_to_id=" & sIRTID))
+        Return doAPI_BF_POST("/direct_messages/new.xml", enumHTTPContentType.WWWFormURLEncoded, "user=" & doAPI_AF_UrlEncode(sPMtoUser) & "&text=" & doAPI_AF_UrlEncode(sPMContent) & IIf(String.IsNullOrEmpty(sIRTID), "", "&in_reply_to_id=" & sIRTID))
     End Function
 
     ''' <summary>
@@ -617,7 +617,7 @@ Module modAPI
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function doAPI_UpdateProfile(ByVal sName As String, ByVal sLocation As String, ByVal sURL As String, ByVal sDesc As String) As objReturn
-        Return doAPI_BF_POST("account/update_profile.xml", enumHTTPContentType.WWWFormURLEncoded, "name=" & sName & "&location=" & sLocation & "&url=" & sURL & "&description=" & sDesc)
+        Return doAPI_BF_POST("account/update_profile.xml", enumHTTPContentType.WWWFormURLEncoded, "name=" & doAPI_AF_UrlEncode(sName) & "&location=" & doAPI_AF_UrlEncode(sLocation) & "&url=" & doAPI_AF_UrlEncode(sURL) & "&description=" & doAPI_AF_UrlEncode(sDesc))
     End Function
 
     ''' <summary>
@@ -629,7 +629,7 @@ Module modAPI
     ''' <remarks></remarks>
     Public Function doAPI_XAuth(ByVal sUsr As String, ByVal sPwd As String) As objReturn
         Dim arrParams As New Collections.ArrayList
-        Dim oHMAC As New Security.Cryptography.HMACSHA1
+        Dim oHMAC As New Security.Cryptography.HMACSHA1(Text.Encoding.ASCII.GetBytes("YOUR_CONSUMER_SECRET&"))
         Dim oRtn As objReturn
         Dim sBaseStr, sHeader, sSignature As String
         Dim aToken() As String
@@ -695,7 +695,7 @@ Module modAPI
             Dim sb As New Text.StringBuilder
             For Each sParam As String In aParams
                 Dim sKey As String = sParam.Substring(0, sParam.IndexOf("="))
-                Dim sValue As String = doAPI_AF_UrlEncode(sParam.Substring(sParam.IndexOf("=") + 1))
+                Dim sValue As String = doAPI_AF_UrlEncode(Uri.UnescapeDataString(sParam.Substring(sParam.IndexOf("=") + 1)))
                 sb.Append("&" & sKey & "=" & sValue)
             Next
             sQuery = sb.ToString
@@ -815,8 +815,9 @@ Module modAPI
                 stmReq.Close()
                 aData = Nothing
             End If
-            Dim res As Net.WebResponse = req.GetResponse()
-            Return New objReturn(1, doSYS_ClearControlChar(New IO.StreamReader(res.GetResponseStream()).ReadToEnd()))
+            Using res As Net.WebResponse = req.GetResponse()
+                Return New objReturn(1, doSYS_ClearControlChar(New IO.StreamReader(res.GetResponseStream()).ReadToEnd()))
+            End Using
         Catch ex As Net.WebException
             If ex.Status = Net.WebExceptionStatus.Timeout And Not bIsRetry Then
                 For i As Integer = 1 To iSYS_MaxRetry
@@ -827,6 +828,7 @@ Module modAPI
                 Next
                 Return New objReturn(-1, String.Empty)
             End If
+            If ex.Status = Net.WebExceptionStatus.Timeout Then Return New objReturn(-1, String.Empty)
             If ex.Response IsNot Nothing Then
                 Dim stmErr As IO.Stream = ex.Response.GetResponseStream()
                 If stmErr.CanSeek Then stmErr.Position = 0
@@ -880,7 +882,7 @@ Module modAPI
                 Dim aPair(1) As String
                 aPair(0) = sPOST.Substring(0, sPOST.IndexOf("="))
                 aPair(1) = sPOST.Substring(sPOST.IndexOf("=") + 1)
-                aPair(1) = doAPI_AF_UrlEncode(aPair(1))
+                aPair(1) = doAPI_AF_UrlEncode(Uri.UnescapeDataString(aPair(1)))
                 arrSign.Add(aPair(0) & "=" & aPair(1))
             Next
         End If
@@ -929,7 +931,7 @@ Module modAPI
     ''' <remarks></remarks>
     Private Function doAPI_AF_GenerateTimeSTAMP() As String
         Dim dStart As New Date(1970, 1, 1, 0, 0, 0)
-        Return DateDiff(DateInterval.Second, dStart, Now).ToString
+        Return DateDiff(DateInterval.Second, dStart, Date.UtcNow).ToString
     End Function
 
     ''' <summary>

@@ -13,6 +13,10 @@ Public Class ApiTests
         Assert.Equal(6, texts.Count)
         Assert.All(texts, Sub(t) Assert.Contains("说说天气", t))
         Assert.DoesNotContain("第8条消息：今天说说天气", texts)
+        ' An ampersand, plus and percent sign go out and come back as written.
+        Assert.Equal(1, modAPI.doAPI_PostStatus("咖啡&茶 1+1=2 100%").iCode)
+        o = modAPI.doAPI_SearchPublicTimeLine("咖啡&茶")
+        Assert.Equal({"咖啡&amp;茶 1+1=2 100%"}, CType(o.oData, ArrayList).Cast(Of modPublic.objFFStatus).Select(Function(s) s.sContent))
     End Sub
 
     <Fact>

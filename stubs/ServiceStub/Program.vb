@@ -107,12 +107,12 @@ Module Program
         Return New ServiceError(iCode, sMessage)
     End Function
 
-    ''' <summary>Query values are URL-encoded; form bodies arrive as the program wrote them, not encoded.</summary>
-    Function ParseParams(s As String, bDecode As Boolean) As Dictionary(Of String, String)
+    ''' <summary>Query, form body and header values all arrive URL-encoded.</summary>
+    Function ParseParams(s As String) As Dictionary(Of String, String)
         Dim d As New Dictionary(Of String, String)
         For Each sPair In s.Split("&"c).Where(Function(p) p.Contains("="))
             Dim k = sPair.Substring(0, sPair.IndexOf("=")), v = sPair.Substring(sPair.IndexOf("=") + 1)
-            d(k) = If(bDecode, Uri.UnescapeDataString(v), v)
+            d(k) = Uri.UnescapeDataString(v)
         Next
         Return d
     End Function
@@ -120,11 +120,11 @@ Module Program
     Function Handle(req As HttpListenerRequest) As Object
         Dim sPath As String = req.Url.AbsolutePath.TrimStart("/"c)
         Dim sQuery As String = If(req.RawUrl.Contains("?"), req.RawUrl.Substring(req.RawUrl.IndexOf("?") + 1), "")
-        Dim q = ParseParams(sQuery, True)
+        Dim q = ParseParams(sQuery)
         If req.HttpMethod = "POST" Then
-            For Each kv In ParseParams(New IO.StreamReader(req.InputStream, Encoding.UTF8).ReadToEnd(), False) : q(kv.Key) = kv.Value : Next
+            For Each kv In ParseParams(New IO.StreamReader(req.InputStream, Encoding.UTF8).ReadToEnd()) : q(kv.Key) = kv.Value : Next
         End If
-        Dim h = ParseParams(Regex.Replace(If(req.Headers("Authorization"), ""), "^OAuth ", "").Replace(",", "&"), True)
+        Dim h = ParseParams(Regex.Replace(If(req.Headers("Authorization"), ""), "^OAuth ", "").Replace(",", "&"))
 
         If req.Url.Host.StartsWith("img.") Then
             Dim m As Match = Regex.Match(sPath, "^(?:(?:s0|l0)/(?<user>[^/]+)|photo/(?<status>s-[0-9a-f]+))\.jpg$|^bg\.png$")
