@@ -238,6 +238,7 @@ Public Class frmBackup
         Call doSwitchControlEnabled(Me.objPanel3)
         Call doSwitchControlEnabled(Me.objPanel4)
         bIsWorking = True
+        lstAllUsers.Clear()
 
         'Determine data type
         Dim sType As String = String.Empty
@@ -1067,14 +1068,14 @@ Public Class frmBackup
                         Call doAF_SaveBase64(doAF_ReadResourceImageToBase64(My.Resources.no_avatar), sOutputPath & "images\", sAvatar & ".jpg")
                     End If
 
-                    sText = sText.Replace("{$pm_content}", xN.SelectSingleNode("content").InnerText)
+                    sText = sText.Replace("{$pm_content}", Web.HttpUtility.HtmlEncode(xN.SelectSingleNode("content").InnerText))
                     sText = sText.Replace("{$status_time}", xN.SelectSingleNode("created_at").InnerText)
                     sOutput.Append(sText)
 
                     xN_Temp = xN.SelectSingleNode("irt")
                     If Not xN_Temp Is Nothing Then
                         sText = doSYS_UnBase64Text("PGRpdiBjbGFzcz0icG1faXJ0Ym94Ij7lm57lpI3ljp/mlofvvJp7JHBtX2lydGNvbnRlbnR9PC9kaXY+")
-                        sText = sText.Replace("{$pm_irtcontent}", xN_Temp.SelectSingleNode("content").InnerText)
+                        sText = sText.Replace("{$pm_irtcontent}", Web.HttpUtility.HtmlEncode(xN_Temp.SelectSingleNode("content").InnerText))
                         sOutput.Append(sText)
                     End If
 
@@ -1102,7 +1103,7 @@ Public Class frmBackup
         sTemp = doSYS_UnBase64Text("PCFET0NUWVBFIGh0bWwgUFVCTElDICItLy9XM0MvL0RURCBYSFRNTCAxLjAgVHJhbnNpdGlvbmFsLy9FTiIgImh0dHA6Ly93d3cudzMub3JnL1RSL3hodG1sMS9EVEQveGh0bWwxLXRyYW5zaXRpb25hbC5kdGQiPg0KPGh0bWwgeG1sbnM9Imh0dHA6Ly93d3cudzMub3JnLzE5OTkveGh0bWwiPg0KPGhlYWQ+DQo8bWV0YSBodHRwLWVxdWl2PSJDb250ZW50LVR5cGUiIGNvbnRlbnQ9InRleHQvaHRtbDsgY2hhcnNldD11dGYtOCIgLz4NCjxsaW5rIHJlbD0ic3R5bGVzaGVldCIgaHJlZj0iY3NzL3N0eWxlLmNzcyIgdHlwZT0idGV4dC9jc3MiIGNoYXJzZXQ9InV0Zi04IiAvPg0KPGxpbmsgcmVsPSJzdHlsZXNoZWV0IiBocmVmPSJjc3MvanF1ZXJ5LmZhbmN5Ym94LmNzcyIgdHlwZT0idGV4dC9jc3MiIGNoYXJzZXQ9InV0Zi04IiAvPg0KPHNjcmlwdCBzcmM9ImpzL2pxdWVyeS0xLjExLjEubWluLmpzIj48L3NjcmlwdD4NCjxzY3JpcHQgc3JjPSJqcy9qcy5qcyI+PC9zY3JpcHQ+DQo8c2NyaXB0IHNyYz0ianMvanF1ZXJ5LmZhbmN5Ym94LnBhY2suanMiPjwvc2NyaXB0Pg0KPHN0eWxlPg0KCWJvZHkge2JhY2tncm91bmQ6eyR1c2VyaW5mb19iZ2NvbG9yfSB1cmwoJ2ltYWdlcy9fYmcuanBnJykgeyR1c2VyaW5mb19pc2JndGlsZWR9IGZpeGVkIHRvcCBsZWZ0OyBjb2xvcjp7JHVzZXJpbmZvX3RleHRjb2xvcn07fQ0KCWEge2NvbG9yOnskdXNlcmluZm9fbGlua2NvbG9yfX0NCjwvc3R5bGU+DQo8dGl0bGU+eyRkYXRhaW5mb190aXRsZX08L3RpdGxlPg0KPC9oZWFkPg==")
 
         'Session 1: Title
-        sTemp = sTemp.Replace("{$datainfo_title}", x.SelectSingleNode("/data/baseuser/profile").Attributes("uname").InnerText & "的饭否" & IIf(sDataType = "status", "消息", "收藏") & "备份")
+        sTemp = sTemp.Replace("{$datainfo_title}", x.SelectSingleNode("/data/baseuser/profile").Attributes("uname").InnerText & "的饭否" & IIf(sDataType = "status", "消息", IIf(sDataType = "fav", "收藏", "私信")) & "备份")
 
         'Session 1: Background color
         sTemp = sTemp.Replace("{$userinfo_bgcolor}", x.SelectSingleNode("/data/baseuser/decoset").Attributes("bg").InnerText)
@@ -1177,7 +1178,7 @@ Public Class frmBackup
 
         'Show content
         sTemp = doSYS_UnBase64Text("PHA+eyRzdGF0dXNfY29udGVudH08L3A+")
-        sTemp = sTemp.Replace("{$status_content}", xN_Root.SelectSingleNode("content").InnerText)
+        sTemp = sTemp.Replace("{$status_content}", Web.HttpUtility.HtmlEncode(xN_Root.SelectSingleNode("content").InnerText))
         sOutput.Append(sTemp)
 
         'Show date and source
@@ -1275,6 +1276,7 @@ Public Class frmBackup
             End Try
             Exit For
         Next iRetryCount
+        objWC.Dispose()
 
         If iRetryCount > 3 Then
             Call doUpdateStatus("下载失败")
@@ -1298,7 +1300,7 @@ Public Class frmBackup
         Dim ms As New IO.MemoryStream
         objBitmap.Save(ms, ImageFormat.Png)
 
-        Dim sTemp As String = Convert.ToBase64String(ms.GetBuffer)
+        Dim sTemp As String = Convert.ToBase64String(ms.ToArray)
         ms.Dispose()
         Return sTemp
     End Function

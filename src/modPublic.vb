@@ -8,7 +8,7 @@ Public Module modPublic
 	Public sSYS_AppVer As String = My.Application.Info.Version.ToString & " [SP]"
 
 	'#= 系统信息
-	Public sSYS_AppPath As String = Environment.CurrentDirectory & "\"
+	Public sSYS_AppPath As String = IO.Path.GetDirectoryName(GetType(modPublic).Assembly.Location) & "\"
 	Public sSYS_INIPath As String = sSYS_AppPath & "settings.xml"
 	''' <summary>
 	''' Codes 0–31, 127 and 65535, all removed by doSYS_ClearControlChar.

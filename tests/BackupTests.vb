@@ -46,7 +46,7 @@ Public Class BackupTests
         f.Show()
         Dim x As XmlDocument = Backup(f)
         Assert.Matches("fanhe_tester_\d{14}_status_all\.xml$", LastOutput(f))
-        Assert.Equal(Path.GetFullPath(modPublic.sSYS_AppPath), Path.GetDirectoryName(LastOutput(f)) & "/")
+        Assert.Equal(Path.GetDirectoryName(GetType(frmBackup).Assembly.Location), Path.GetDirectoryName(LastOutput(f)))
         Dim expected As String() = Ids(modAPI.doAPI_LoadStatus("tester", 60, 1)).Concat(Ids(modAPI.doAPI_LoadStatus("tester", 60, 2))).ToArray()
         Assert.Equal(expected, x.SelectNodes("/data/statuses/status/@id").Cast(Of XmlNode).Select(Function(n) n.Value).ToArray())
         Dim irt As XmlNode = x.SelectSingleNode("/data/statuses/status[in_reply_to]")
@@ -193,7 +193,7 @@ Public Class BackupTests
         ' A saved backup with an empty status: left out of the pages only while the option is on.
         Dim sSaved As String = sDir & "/saved.xml"
         File.WriteAllText(sSaved, "<?xml version=""1.0"" encoding=""UTF-8""?><data type=""status"" backuptime=""2025-01-01 00:00:00""><statuses>" &
-            "<status id=""s-1"" rawid=""1"" fav=""False"" sender=""tester""><created_at>2025-01-01 08:00:00</created_at><content>有内容</content><source>网页</source></status>" &
+            "<status id=""s-1"" rawid=""1"" fav=""False"" sender=""tester""><created_at>2025-01-01 08:00:00</created_at><content>有内容 &lt;b&gt;标签&lt;/b&gt;</content><source>网页</source></status>" &
             "<status id=""s-2"" rawid=""2"" fav=""False"" sender=""tester""><created_at>2025-01-02 08:00:00</created_at><content></content><source>幽灵来源</source></status>" &
             "</statuses><users /><baseuser><profile uid=""tester"" uname=""测试员"" /><created_at>2010-03-01 16:00:00</created_at><statistics fo=""3"" foer=""65"" status=""70"" fav=""8"" />" &
             "<avatar></avatar><decoset bgimage="""" bgdata="""" bg=""#fff"" text=""#000"" link=""#00f"" sidefill=""#eee"" sideborder=""#ccc"" isbgtiled=""False"" /></baseuser></data>")
@@ -203,9 +203,28 @@ Public Class BackupTests
             Directory.CreateDirectory(sOut)
             Assert.StartsWith("备份完成", Export(f, f.optExport_HTML, f.mnuExport_ExportSaved, f.cmdOpenFile, sSaved, f.cmdFolder, sOut))
             Dim sPage As String = File.ReadAllText(Directory.GetDirectories(sOut).Single() & "/p1.html")
-            Assert.Contains("有内容", sPage)
+            Assert.Contains("有内容 &lt;b&gt;标签&lt;/b&gt;", sPage)
             Assert.Equal(Not bInvalid, sPage.Contains("幽灵来源"))
         Next
         f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub BackupsGoBesideTheProgramFromAnyWorkingFolder()
+        Dim sHere As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Path.GetTempPath()
+        ' A domain of its own, so that the program's settings are read afresh from this folder.
+        Dim d As AppDomain = AppDomain.CreateDomain("elsewhere", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            d.DoCallBack(AddressOf ReadAppPath)
+            Assert.Equal(Path.GetDirectoryName(GetType(frmBackup).Assembly.Location) & "\", d.GetData("path"))
+        Finally
+            AppDomain.Unload(d)
+            Environment.CurrentDirectory = sHere
+        End Try
+    End Sub
+
+    Private Shared Sub ReadAppPath()
+        AppDomain.CurrentDomain.SetData("path", modPublic.sSYS_AppPath)
     End Sub
 End Class
