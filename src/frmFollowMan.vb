@@ -248,9 +248,11 @@ Public Class frmFollowMan
 
     Private Sub btnSource_RefreshCurrent_Click(sender As System.Object, e As System.EventArgs) Handles btnSource_RefreshCurrent.Click
         doResetListView(objList_Data)
-        ' Reuses the last type and page counter unchanged. After a full load the counter is
-        ' already one past the last page fetched. Before any load the type is NotSpecified, no
-        ' case matches, and the Nothing result becomes 0 ("no more data").
+        ' Reuses the last type. A page load keeps its page counter; a full load, whose counter is
+        ' already one past the last page fetched, starts again at page 1. Before any load the type
+        ' is NotSpecified, no case matches, and the Nothing result becomes 0 ("no more data").
+        If eLastDataType = enumFollowManSourceType.FollowingAll Or eLastDataType = enumFollowManSourceType.FollowerAll Or _
+           eLastDataType = enumFollowManSourceType.BlackListAll Or eLastDataType = enumFollowManSourceType.FollowReqAll Then iLastDataPage = 1
         bw_LoadData.RunWorkerAsync(eLastDataType)
     End Sub
 
@@ -504,9 +506,9 @@ Public Class frmFollowMan
 
     Private Sub mnuDataOP_CheckFriendship_Click(sender As System.Object, e As System.EventArgs) Handles mnuDataOP_CheckFriendship.Click
         With objList_Data
-            If .SelectedItems.Count = 1 Then
-                ' Runs the query synchronously on the UI thread. The two toggle calls around it
-                ' pair up and restore the controls.
+            If .SelectedItems.Count = 1 And Not bIsWorking Then
+                ' Runs the query synchronously on the UI thread, not while a worker runs. The two
+                ' toggle calls around it pair up and restore the controls.
                 bIsWorking = True
                 doSwitchControlsEnabled()
                 Call doCheckFriendShip(.SelectedItems(0).SubItems(1).Text, .SelectedIndices(0))
@@ -519,7 +521,7 @@ Public Class frmFollowMan
 
     Private Sub mnuDataOP_CheckIfBlocked_Click(sender As System.Object, e As System.EventArgs) Handles mnuDataOP_CheckIfBlocked.Click
         With objList_Data
-            If .SelectedItems.Count = 1 Then
+            If .SelectedItems.Count = 1 And Not bIsWorking Then
                 bIsWorking = True
                 doSwitchControlsEnabled()
 
@@ -624,8 +626,8 @@ Public Class frmFollowMan
                     Next
                 Else
                     ' Only the first row is tested, and non-numeric columns such as the nickname
-                    ' are not sortable.
-                    If IsNumeric(.Items(0).SubItems(e.Column).Text) Then
+                    ' are not sortable. No sort while a worker writes rows by index.
+                    If IsNumeric(.Items(0).SubItems(e.Column).Text) And Not bIsWorking Then
                         bw_DataListSort.RunWorkerAsync(e.Column)
                     End If
                 End If
@@ -703,7 +705,12 @@ Public Class frmFollowMan
     End Sub
 
     Private Sub doUpdateStatus(s As String)
-        lblStatus.Text = s
+        If Me.InvokeRequired Then
+            Dim d As New odl_UpdateStatus(AddressOf doUpdateStatus)
+            Me.Invoke(d, New Object() {s})
+        Else
+            lblStatus.Text = s
+        End If
     End Sub
 
     Private Sub doResetListView(lv As ListViewNF)
@@ -752,6 +759,8 @@ Public Class frmFollowMan
     End Sub
 
     Public Delegate Sub odl_SwitchControlsEnabled()
+
+    Public Delegate Sub odl_UpdateStatus(s As String)
 
     Public Delegate Function odl_GetValue_DataPerPage() As Integer
 #End Region
@@ -1237,8 +1246,8 @@ Public Class frmFollowMan
         bIsWorking = True
         doSwitchControlsEnabled()
 
-        ' Every row is taken, whatever column 5 holds, so rows already marked 成功 run again unless
-        ' removed first.
+        ' Only rows with an empty column 5 run: rows already done are skipped, and ResetFailure
+        ' empties failed rows to run them again.
         Dim lst As ArrayList = doGetOPListItems()
         Dim objLVI As ListViewItem
         Dim objCurrent As Object = Nothing
@@ -1251,6 +1260,7 @@ Public Class frmFollowMan
             doUpdateStatus("正在处理，请稍候...")
             For i = 0 To lst.Count - 1
                 objLVI = CType(lst.Item(i), ListViewItem)
+                If Not String.IsNullOrEmpty(objLVI.SubItems(5).Text) Then Continue For
                 sID = objLVI.SubItems(1).Text
                 sOperation = objLVI.SubItems(2).Text
 

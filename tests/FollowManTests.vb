@@ -53,6 +53,9 @@ Public Class FollowManTests
         Assert.Equal("已无有更多数据可以加载。", f.lblStatus.Text)
         Load(f.optSource_Foer, f.btnSource_LoadAll)
         Assert.Equal((65, "操作完成，本次共加载数据 65 条。"), (List("objList_Data").Items.Count, f.lblStatus.Text))
+        ' A reload after all pages loads them all again.
+        Run(f.bw_LoadData, AddressOf f.btnSource_RefreshCurrent.PerformClick)
+        Assert.Equal(65, List("objList_Data").Items.Count)
 
         Load(f.optSource_Blacklist)
         Assert.Equal({"dave"}, Column("objList_Data", 1))
@@ -124,6 +127,25 @@ Public Class FollowManTests
     End Sub
 
     <Fact>
+    Public Sub NoSortOrSingleRowCheckWhileTheCheckRuns()
+        Load(f.optSource_Fo)
+        UI.Reset(DialogResult.Yes)
+        f.btnData_CheckMutualFollow.PerformClick()
+        ' The worker waits for the UI thread at its first control toggle, with its busy flag set.
+        Dim fWorking = GetType(frmFollowMan).GetField("bIsWorking", flags)
+        Threading.SpinWait.SpinUntil(Function() CBool(fWorking.GetValue(f)), 10000)
+        Raise("objList_Data_ColumnClick", List("objList_Data"), New ColumnClickEventArgs(6))
+        Assert.False(f.bw_DataListSort.IsBusy)
+        SelectOnly("bob")
+        f.mnuDataOP_CheckFriendship.PerformClick()
+        f.mnuDataOP_CheckIfBlocked.PerformClick()
+        Assert.True(fWorking.GetValue(f))
+        UI.Pump(Function() Not f.bw_FriendshipCheck.IsBusy AndAlso f.btnOP_DoWork.Enabled)
+        Assert.Equal({"alice", "bob", "grace"}, Column("objList_Data", 1))
+        Assert.Equal({"√", "", "√"}, Column("objList_Data", 14))
+    End Sub
+
+    <Fact>
     Public Sub QueuedFollowOperationsRunAgainstTheService()
         Load(f.optSource_Fo)
         Row("bob").Text = "√"
@@ -146,6 +168,10 @@ Public Class FollowManTests
 
         f.btnOP_ResetFailure.PerformClick()
         Assert.Equal({"成功", "成功", "成功", "", ""}, Column("objList_OP", 5))
+        ' Running again runs only the reset rows.
+        Run(f.bw_DoWork, AddressOf f.btnOP_DoWork.PerformClick)
+        Assert.Equal({"成功", "成功", "成功", "失败：没有拉黑此用户", "失败：已经关注了此用户"}, Column("objList_OP", 5))
+        f.btnOP_ResetFailure.PerformClick()
         f.btnOP_RemoveSuccess.PerformClick()
         Assert.Equal({"UNBLOCK", "FOLLOW"}, Column("objList_OP", 2))
         List("objList_OP").Items(0).Text = "√"
