@@ -13,7 +13,7 @@ Public Class frmLogin
     End Sub
     Private Sub btnLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLogin.Click
         If doCheckEmptyField() Then
-            bw_Login.RunWorkerAsync()
+            If Not bw_Login.IsBusy Then bw_Login.RunWorkerAsync()
         Else
             doChangeStatusText("请输入完整的登录信息！", False)
         End If

@@ -17,6 +17,7 @@ Public Class frmSearch
 
     Public Delegate Sub odl_SwitchControlsEnabled()
     Public Delegate Sub odl_InsertListViewData(ByVal lvi As objFFStatus)
+    Public Delegate Sub odl_UpdateStatus(ByVal s As String)
 
 #Region "Form Level Operations"
 
@@ -37,6 +38,13 @@ Public Class frmSearch
 
 #Region "Control Level Operations"
     Private Sub btnDoWork_Click(sender As System.Object, e As EventArgs) Handles btnDoWork.Click
+        ' A keyword is required unless a date range is set. For example, include "cat", exact
+        ' "black dog" and exclude "kitten" give: cat "black dog" -kitten
+        If Not Me.chkDateRange.Checked And String.IsNullOrEmpty(Me.txtKeyword_Include.Text) Then
+            MsgBox("至少提供一个关键字，请在「包含关键字」内输入要搜索的内容。", MsgBoxStyle.Information, "提示")
+            Exit Sub
+        End If
+
         If Me.optSearchIn_All.Checked Then
             eSearchIn = enumSearchIn.All
         End If
@@ -51,13 +59,6 @@ Public Class frmSearch
         End If
 
         Dim BuildSearchString As New System.Text.StringBuilder
-
-        ' A keyword is required unless a date range is set. For example, include "cat", exact
-        ' "black dog" and exclude "kitten" give: cat "black dog" -kitten
-        If Not Me.chkDateRange.Checked And String.IsNullOrEmpty(Me.txtKeyword_Include.Text) Then
-            MsgBox("至少提供一个关键字，请在「包含关键字」内输入要搜索的内容。", MsgBoxStyle.Information, "提示")
-            Exit Sub
-        End If
 
         BuildSearchString.Append(Me.txtKeyword_Include.Text)
 
@@ -184,7 +185,12 @@ Public Class frmSearch
     End Sub
 
     Private Sub doUpdateStatus(ByVal s As String)
-        Me.lblStatus.Text = s
+        If Me.InvokeRequired Then
+            Dim odl As New odl_UpdateStatus(AddressOf doUpdateStatus)
+            Me.Invoke(odl, s)
+        Else
+            Me.lblStatus.Text = s
+        End If
     End Sub
 
     Private Sub doSwitchControlsEnabled()

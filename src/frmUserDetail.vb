@@ -182,7 +182,7 @@ Public Class frmUserDetail
     End Function
 
     Private Sub bw_LoadAvatar_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bw_LoadAvatar.DoWork
-        Dim bDat() As Byte, ms As IO.MemoryStream, WC As WebClient
+        Dim bDat() As Byte, ms As IO.MemoryStream, WC As WebClient = Nothing
         Try
             WC = New WebClient
             bDat = WC.DownloadData(lviData.SubItems(10).Text)
@@ -192,6 +192,7 @@ Public Class frmUserDetail
             imgAvatar.Invoke(Sub() imgAvatar.Image = Image.FromStream(ms))
             WC.Dispose()
         Catch
+            If WC IsNot Nothing Then WC.Dispose()
             imgAvatar.Invoke(Sub() imgAvatar.Image = My.Resources.no_avatar)
         End Try
     End Sub

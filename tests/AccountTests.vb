@@ -43,6 +43,7 @@ Public Class AccountTests
     <Fact>
     Public Sub ProfileLoadsAndSubmitsTheFourFields()
         Service.SignIn()
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim f As New frmProfile
         f.Show()
         UI.Pump(Function() f.lblStatus.Text = "就绪")
@@ -50,12 +51,13 @@ Public Class AccountTests
         f.txtName.Text = "新名字"
         f.txtLocation.Text = "杭州 西湖"
         f.txtURL.Text = "http://example.org/me"
-        f.txtDescription.Text = "新的简介"
+        f.txtDescription.Text = "新的简介 & 100% 1+1"
         f.btnSubmit.PerformClick()
         UI.Pump(Function() f.lblStatus.Text = "修改成功！" AndAlso f.btnSubmit.Enabled)
         f.Dispose()
+        Control.CheckForIllegalCrossThreadCalls = False
         Assert.Equal(1, modAPI.doAPI_VerifyCredentials().iCode)
-        Assert.Equal({"新名字", "杭州 西湖", "http://example.org/me", "新的简介"}, {modPublic.sCU_Name, modPublic.sCU_Location, modPublic.sCU_URL, modPublic.sCU_Desc})
+        Assert.Equal({"新名字", "杭州 西湖", "http://example.org/me", "新的简介 & 100% 1+1"}, {modPublic.sCU_Name, modPublic.sCU_Location, modPublic.sCU_URL, modPublic.sCU_Desc})
     End Sub
 
     <Fact>

@@ -13,12 +13,15 @@ Public MustInherit Class FormTests(Of T As {Form, New})
     Protected Sub New()
         Service.SignIn()
         UI.Reset()
+        ' The workers may reach the form's controls only through Invoke.
+        Control.CheckForIllegalCrossThreadCalls = True
         f = New T
         f.Show()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         f.Dispose()
+        Control.CheckForIllegalCrossThreadCalls = False
         Service.StopService()
     End Sub
 
