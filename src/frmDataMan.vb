@@ -1382,13 +1382,14 @@ Public Class frmDataMan
                                                 '//    特殊语法处理
                                                 If sOpSplit.Length = 2 Then
                                                     ' SubItems(5) of an operation item is the content
-                                                    ' column. For example, nickname "amy" with content
+                                                    ' column, HTML-encoded as loaded and decoded to
+                                                    ' post. For example, nickname "amy" with content
                                                     ' "hello" posts "转@amy hello"; with the prefix
                                                     ' "nice" the text becomes "nice 转@amy hello".
-                                                    Dim roResult As objReturn = doAPI_PostStatus("转@" & doSYS_UnBase64Text(sOpSplit(1)) & " " & lvi.SubItems(5).Text, "", "")
+                                                    Dim roResult As objReturn = doAPI_PostStatus("转@" & doSYS_UnBase64Text(sOpSplit(1)) & " " & Web.HttpUtility.HtmlDecode(lvi.SubItems(5).Text), "", "")
                                                     doSetOPListItemResult(roResult, i, "转发消息")
                                                 Else
-                                                    Dim roResult As objReturn = doAPI_PostStatus(doSYS_UnBase64Text(sOpSplit(2)) & " 转@" & doSYS_UnBase64Text(sOpSplit(1)) & " " & lvi.SubItems(5).Text, "", "")
+                                                    Dim roResult As objReturn = doAPI_PostStatus(doSYS_UnBase64Text(sOpSplit(2)) & " 转@" & doSYS_UnBase64Text(sOpSplit(1)) & " " & Web.HttpUtility.HtmlDecode(lvi.SubItems(5).Text), "", "")
                                                     doSetOPListItemResult(roResult, i, "转发消息")
                                                 End If
                                             Else

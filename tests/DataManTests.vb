@@ -118,6 +118,8 @@ Public Class DataManTests
         ' The context menu acts on the one selected row.
         lv.Items(0).Selected = False
         lv.Items(1).Selected = True
+        ' A status with an ampersand, as the list shows it.
+        lv.Items(1).SubItems(7).Text = "R&amp;B"
         UI.InputAnswer = ""
         f.mnuDataOP_Repost.PerformClick()
         f.mnuDataOP_Fav.PerformClick()
@@ -127,6 +129,7 @@ Public Class DataManTests
         Dim latest = CType(CType(modAPI.doAPI_LoadStatus("tester", 2, 1), modPublic.objData).oData, ArrayList)
         Assert.Equal("转@测试员 " & lv.Items(1).SubItems(7).Text, latest(0).sContent)
         Assert.Equal("好 转@测试员 " & sFirstText, latest(1).sContent)
+        Assert.Equal(1, CType(modAPI.doAPI_SearchPublicTimeLine("R&B"), modPublic.objData).oData.Count)
         Assert.Equal(1, modAPI.doAPI_VerifyCredentials().iCode)
         Assert.Equal(9, modPublic.iCU_Fav)
         Assert.Equal(71, modPublic.iCU_Status)
