@@ -979,14 +979,8 @@ Public Class frmDataMan
         doUpdateStatus("就绪")
     End Sub
 
-    Delegate Sub odl_UpdateStatus(ByVal s As String)
     Private Sub doUpdateStatus(ByVal s As String)
-        If Me.InvokeRequired Then
-            Dim oDelegate As New odl_UpdateStatus(AddressOf doUpdateStatus)
-            Me.Invoke(oDelegate, New Object() {s})
-        Else
-            lblStatus.Text = s
-        End If
+        doSYS_SetStatusText(Me, lblStatus, s)
     End Sub
 
     Delegate Sub odlSwitchControlsEnabled()

@@ -705,12 +705,7 @@ Public Class frmFollowMan
     End Sub
 
     Private Sub doUpdateStatus(s As String)
-        If Me.InvokeRequired Then
-            Dim d As New odl_UpdateStatus(AddressOf doUpdateStatus)
-            Me.Invoke(d, New Object() {s})
-        Else
-            lblStatus.Text = s
-        End If
+        doSYS_SetStatusText(Me, lblStatus, s)
     End Sub
 
     Private Sub doResetListView(lv As ListViewNF)
@@ -759,8 +754,6 @@ Public Class frmFollowMan
     End Sub
 
     Public Delegate Sub odl_SwitchControlsEnabled()
-
-    Public Delegate Sub odl_UpdateStatus(s As String)
 
     Public Delegate Function odl_GetValue_DataPerPage() As Integer
 #End Region

@@ -82,13 +82,7 @@ Public Class frmProfile
 
     Private Sub doUpdateStatus(ByVal s As String)
 
-        ' The workers call this too; Invoke reruns it on the UI thread.
-        If Me.InvokeRequired Then
-            Dim odl As New odl_UpdateStatus(AddressOf doUpdateStatus)
-            Me.Invoke(odl, s)
-        Else
-            Me.lblStatus.Text = s
-        End If
+        doSYS_SetStatusText(Me, Me.lblStatus, s)
 
     End Sub
 
@@ -207,8 +201,6 @@ Public Class frmProfile
 
     'Declare delegate to switch control(s) enabled status
     Public Delegate Sub odl_SwitchControlsEnabled()
-
-    Public Delegate Sub odl_UpdateStatus(ByVal s As String)
 
     'Declare delegate to update text
     Public Delegate Sub odl_SetTextboxValue(ByVal o As TextBox, ByVal s As String)

@@ -17,7 +17,6 @@ Public Class frmSearch
 
     Public Delegate Sub odl_SwitchControlsEnabled()
     Public Delegate Sub odl_InsertListViewData(ByVal lvi As objFFStatus)
-    Public Delegate Sub odl_UpdateStatus(ByVal s As String)
 
 #Region "Form Level Operations"
 
@@ -185,12 +184,7 @@ Public Class frmSearch
     End Sub
 
     Private Sub doUpdateStatus(ByVal s As String)
-        If Me.InvokeRequired Then
-            Dim odl As New odl_UpdateStatus(AddressOf doUpdateStatus)
-            Me.Invoke(odl, s)
-        Else
-            Me.lblStatus.Text = s
-        End If
+        doSYS_SetStatusText(Me, Me.lblStatus, s)
     End Sub
 
     Private Sub doSwitchControlsEnabled()

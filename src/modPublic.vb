@@ -58,6 +58,17 @@ Public Module modPublic
 			doSYS_MakeObjBG_Transparent(o)
 		Next
 	End Sub
+	''' <summary>
+	''' Sets a status bar label's text on the form's UI thread. Workers call it too: Invoke waits
+	''' until the text is set.
+	''' </summary>
+	Public Sub doSYS_SetStatusText(ByVal w As Form, ByVal o As ToolStripItem, ByVal s As String)
+		If w.InvokeRequired Then
+			w.Invoke(New MethodInvoker(Sub() o.Text = s))
+		Else
+			o.Text = s
+		End If
+	End Sub
 	Public Sub doSYS_ShowAPIInfo(ByVal lblAPI As ToolStripLabel)
 		' Placeholder shown while the quota request runs on this thread.
 		lblAPI.Text = "API [...]"
