@@ -629,12 +629,12 @@ Module modAPI
     ''' <remarks></remarks>
     Public Function doAPI_XAuth(ByVal sUsr As String, ByVal sPwd As String) As objReturn
         Dim arrParams As New Collections.ArrayList
-        Dim oHMAC As New Security.Cryptography.HMACSHA1(Text.Encoding.ASCII.GetBytes("YOUR_CONSUMER_SECRET&"))
+        Dim oHMAC As New Security.Cryptography.HMACSHA1(Text.Encoding.ASCII.GetBytes(sOA_SSec & "&"))
         Dim oRtn As objReturn
         Dim sBaseStr, sHeader, sSignature As String
         Dim aToken() As String
         With arrParams
-            .Add("oauth_consumer_key=YOUR_CONSUMER_KEY")
+            .Add("oauth_consumer_key=" & sOA_SKey)
             .Add("oauth_signature_method=HMAC-SHA1")
             .Add("oauth_timestamp=" & doAPI_AF_GenerateTimeSTAMP())
             .Add("oauth_nonce=" & doAPI_AF_GenerateNonce())
@@ -651,10 +651,10 @@ Module modAPI
         Next
         sBaseStr = sBaseStr.Substring(1)
         sHeader = sHeader.Substring(1)
-        sBaseStr = "GET&" & doAPI_AF_UrlEncode("http://fanfou.com/oauth/access_token") & "&" & doAPI_AF_UrlEncode(sBaseStr)
+        sBaseStr = "GET&" & doAPI_AF_UrlEncode(sOA_AccessTokenURL) & "&" & doAPI_AF_UrlEncode(sBaseStr)
         sSignature = Convert.ToBase64String(oHMAC.ComputeHash(Text.Encoding.UTF8.GetBytes(sBaseStr)))
         sHeader = sHeader & ",oauth_signature=" & sSignature
-        oRtn = doAPI_BF_SendHTTPRequest("http://fanfou.com/oauth/access_token", enumHTTPMethod.httpGET, enumHTTPContentType.NotSpecified, sHeader, "", False)
+        oRtn = doAPI_BF_SendHTTPRequest(sOA_AccessTokenURL, enumHTTPMethod.httpGET, enumHTTPContentType.NotSpecified, sHeader, "", False)
         Select Case oRtn.iCode
             Case 1
                 aToken = oRtn.sText.Split("&"c)
@@ -849,7 +849,7 @@ Module modAPI
                                          Optional ByVal sPOSTcontent As String = "") As String
         Dim arrOAuth As New Collections.ArrayList
         Dim arrSign As New Collections.ArrayList
-        Dim oHMAC As New Security.Cryptography.HMACSHA1(Text.Encoding.ASCII.GetBytes("YOUR_CONSUMER_SECRET&" & sOA_CSec))
+        Dim oHMAC As New Security.Cryptography.HMACSHA1(Text.Encoding.ASCII.GetBytes(sOA_SSec & "&" & sOA_CSec))
         Dim sContentType As String
         Dim sMethod As String = doAPI_AF_ReturnHTTPMethod(eHTTPMethod)
         sContentType = doAPI_AF_ReturnHTTPContentType(eHTTPContentType)
@@ -857,7 +857,7 @@ Module modAPI
         Dim sHeader As String = ""
         Dim sURL, sSignature As String
         With arrOAuth
-            .Add("oauth_consumer_key=YOUR_CONSUMER_KEY")
+            .Add("oauth_consumer_key=" & sOA_SKey)
             .Add("oauth_token=" & sOA_CKey)
             .Add("oauth_signature_method=HMAC-SHA1")
             .Add("oauth_timestamp=" & doAPI_AF_GenerateTimeSTAMP())
