@@ -1203,7 +1203,7 @@ Public Class frmDataMan
         Else
             '//    下载不成功
             Dim r As objReturn = oLoadedData
-            If r.iCode = -5 Then '                                      已无数据可加载
+            If r.iCode = enumReturnCode.DataOK Then '                   已无数据可加载
                 e.Result = 0
             Else
                 e.Result = r.iCode
@@ -1220,7 +1220,7 @@ Public Class frmDataMan
             doUpdateStatus("操作完成，本次共加载数据 " & iLastDataLoadedCount & " 条。")
         ElseIf iLastDataLoadedCount = 0 Then
             doUpdateStatus("已无有更多数据可以加载。")
-        ElseIf iLastDataLoadedCount = -3 And iOA_APIRem = 0 Then
+        ElseIf iLastDataLoadedCount = enumReturnCode.APILimitReached And iOA_APIRem = 0 Then
             doUpdateStatus("API已耗尽，操作中止，请在" & dOA_APIReset.ToString & "之后再尝试操作。")
         Else
             doUpdateStatus("获取数据时出现错误，操作中止，您可以使用「继续加载」功能手动向下加载。")
@@ -1326,19 +1326,19 @@ Public Class frmDataMan
                                 End If
                                 Dim rr As objReturn = oRet
                                 Select Case rr.iCode
-                                    Case -1
+                                    Case enumReturnCode.MaxRetryAchieved
                                         doSetOPListItemResult(i, "操作中止：请求超时，请稍候再试，已删除 " & iSuccessCount & "条")
                                         Exit Sub
-                                    Case -2
+                                    Case enumReturnCode.InternalError
                                         doSetOPListItemResult(i, "操作中止：发生内部异常，已删除 " & iSuccessCount & "条，调试信息：" & doSYS_GetStrInBase64(rr.sText))
                                         Exit Sub
-                                    Case -3
+                                    Case enumReturnCode.APILimitReached
                                         doSetOPListItemResult(i, "操作中止：API已耗尽，请在 " & dOA_APIReset.ToString & " 之后再试，已删除" & iSuccessCount & "条")
                                         Exit Sub
                                     Case -4
                                         doSetOPListItemResult(i, "操作中止：发生内部错误-4，已删除 " & iSuccessCount & "条")
                                         Exit Sub
-                                    Case -5
+                                    Case enumReturnCode.DataOK
                                         ' This is the only DELETEALL result that is not an abort
                                         ' message. It does not end with "成功", so btnOP_RemoveAll
                                         ' keeps it in the queue.

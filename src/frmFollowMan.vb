@@ -962,7 +962,7 @@ Public Class frmFollowMan
                     objResult = objObj
                     ' Code -5 is treated as the end of the data rather than an error, so it
                     ' reports zero rows.
-                    If objResult.iCode = -5 Then
+                    If objResult.iCode = enumReturnCode.DataOK Then
                         e.Result = 0
                     Else
                         e.Result = objResult.iCode
@@ -1000,7 +1000,7 @@ Public Class frmFollowMan
                         objResult = objObj
                         ' The loop ends only on a non-data result. A -5 ends it normally with the
                         ' running total; any other code replaces the total with that code.
-                        If objResult.iCode = -5 Then
+                        If objResult.iCode = enumReturnCode.DataOK Then
                             e.Result = iCount
                             Exit Do
                         Else
@@ -1020,7 +1020,7 @@ Public Class frmFollowMan
             doUpdateStatus("操作完成，本次共加载数据 " & iLastDataLoadedCount & " 条。")
         ElseIf iLastDataLoadedCount = 0 Then
             doUpdateStatus("已无有更多数据可以加载。")
-        ElseIf iLastDataLoadedCount = -3 And iOA_APIRem = 0 Then
+        ElseIf iLastDataLoadedCount = enumReturnCode.APILimitReached And iOA_APIRem = 0 Then
             doUpdateStatus("API已耗尽，操作中止，请在" & dOA_APIReset.ToString & "之后再尝试操作。")
         Else
             doUpdateStatus("获取数据时出现错误，操作中止，您可以使用「继续加载」功能手动向下加载。")

@@ -69,10 +69,10 @@ Public Class frmLogin
                     MsgBox("加载用户信息失败，请稍后再次尝试登录。", MsgBoxStyle.Exclamation, "错误")
                 End If
 
-            Case 0
+            Case enumReturnCode.FunctionError
                 MsgBox("登录失败：" & objRes.sText, MsgBoxStyle.Exclamation, "错误")
 
-            Case -1
+            Case enumReturnCode.MaxRetryAchieved
                 MsgBox("与服务器连接超时，请稍后再试。", MsgBoxStyle.Exclamation, "提示")
 
             Case Else

@@ -294,7 +294,7 @@ Public Class frmSearch
 
             ' An empty result is mapped to 0, so it reports "no more data" rather than an error.
             ' Counts are positive and other failure codes stay negative.
-            If objR.iCode = -5 Then 'No Data
+            If objR.iCode = enumReturnCode.DataOK Then 'No Data
                 Return 0
             Else
                 Return objR.iCode
@@ -306,7 +306,7 @@ Public Class frmSearch
         Select Case iResultCode
             Case 0
                 Call doUpdateStatus("已无有更多数据可以加载。")
-            Case -3 'API Failed
+            Case enumReturnCode.APILimitReached 'API Failed
                 ' A failed API call with no remaining quota means the rate limit was hit, so the
                 ' reset time is shown instead.
                 If iOA_APIRem = 0 Then

@@ -101,7 +101,7 @@ Module modAPI
             xmlList.XmlResolver = Nothing
             xmlList.LoadXml(sXML)
             Dim xmlUserList As Xml.XmlNodeList = xmlList.SelectNodes("/users/user")
-            If xmlUserList.Count = 0 Then Return New objReturn(-5, String.Empty)
+            If xmlUserList.Count = 0 Then Return New objReturn(enumReturnCode.DataOK, String.Empty)
             For Each xmlUser As Xml.XmlNode In xmlUserList
                 Dim oUser As New objFFUser
                 With oUser
@@ -316,7 +316,7 @@ Module modAPI
             xmlDoc.LoadXml(sXML)
             Dim xmlRTList As Xml.XmlNodeList = xmlDoc.SelectNodes("/statuses/status")
             If xmlRTList.Count = 0 Then
-                Return New objReturn(-5, String.Empty)
+                Return New objReturn(enumReturnCode.DataOK, String.Empty)
             Else
                 For Each xmlRT As Xml.XmlNode In xmlRTList
                     oStatus = New objFFStatus
@@ -464,7 +464,7 @@ Module modAPI
                 xmlDoc.LoadXml(oRtn.sText)
                 Dim xmlPMList As Xml.XmlNodeList = xmlDoc.SelectNodes("/direct-messages/direct_message")
                 If xmlPMList.Count = 0 Then
-                    Return New objReturn(-5, String.Empty)
+                    Return New objReturn(enumReturnCode.DataOK, String.Empty)
                 Else
                     For Each xmlPM As Xml.XmlNode In xmlPMList
                         Dim oFFPM As New objFFPM
@@ -663,18 +663,18 @@ Module modAPI
                     sOA_CSec = aToken(1).Substring(aToken(1).IndexOf("=") + 1)
                     Return New objReturn(1, String.Empty)
                 End If
-                Return New objReturn(0, "登录成功，但获取登录令牌失败，服务器返回：" & oRtn.sText)
-            Case 0
+                Return New objReturn(enumReturnCode.FunctionError, "登录成功，但获取登录令牌失败，服务器返回：" & oRtn.sText)
+            Case enumReturnCode.FunctionError
                 If oRtn.sText.Contains("密码错误") Then
-                    Return New objReturn(0, "密码错误，请检查后再试")
+                    Return New objReturn(enumReturnCode.FunctionError, "密码错误，请检查后再试")
                 End If
                 If oRtn.sText.Contains("次数过多") Then
-                    Return New objReturn(0, "服务器已临时禁止该账号通过API登录，请尝试从网页版登录进行解锁，然后再试一次")
+                    Return New objReturn(enumReturnCode.FunctionError, "服务器已临时禁止该账号通过API登录，请尝试从网页版登录进行解锁，然后再试一次")
                 End If
                 If String.IsNullOrEmpty(oRtn.sText) Then
-                    Return New objReturn(0, "服务器没有返回任何信息，请稍后再试")
+                    Return New objReturn(enumReturnCode.FunctionError, "服务器没有返回任何信息，请稍后再试")
                 End If
-                Return New objReturn(0, "服务器返回以下信息：" & vbCrLf & doAPI_AF_ExtractError(oRtn.sText))
+                Return New objReturn(enumReturnCode.FunctionError, "服务器返回以下信息：" & vbCrLf & doAPI_AF_ExtractError(oRtn.sText))
             Case Else
                 Return oRtn
         End Select
@@ -713,16 +713,16 @@ Module modAPI
             If iOA_APIRem > 0 Then
                 Dim oRtn As objReturn = doAPI_BF_SendHTTPRequest(sFullURL, enumHTTPMethod.httpGET, enumHTTPContentType.NotSpecified, doAPI_AF_MakeHeader(sFullURL, enumHTTPMethod.httpGET, enumHTTPContentType.NotSpecified, ""), "", False)
                 Select Case oRtn.iCode
-                    Case 0
-                        Return New objReturn(0, doAPI_AF_ExtractError(oRtn.sText))
+                    Case enumReturnCode.FunctionError
+                        Return New objReturn(enumReturnCode.FunctionError, doAPI_AF_ExtractError(oRtn.sText))
                     Case Else
                         Return oRtn
                 End Select
             Else
-                Return New objReturn(-3, "")
+                Return New objReturn(enumReturnCode.APILimitReached, "")
             End If
         Else
-            Return New objReturn(-3, "")
+            Return New objReturn(enumReturnCode.APILimitReached, "")
         End If
     End Function
 
@@ -745,16 +745,16 @@ Module modAPI
             If iOA_APIRem > 0 Then
                 Dim oRtn As objReturn = doAPI_BF_SendHTTPRequest(sFullURL, enumHTTPMethod.httpPOST, eHTTPContentType, doAPI_AF_MakeHeader(sFullURL, enumHTTPMethod.httpPOST, eHTTPContentType, sPOSTdata), sPOSTdata, False)
                 Select Case oRtn.iCode
-                    Case 0
-                        Return New objReturn(0, doAPI_AF_ExtractError(oRtn.sText))
+                    Case enumReturnCode.FunctionError
+                        Return New objReturn(enumReturnCode.FunctionError, doAPI_AF_ExtractError(oRtn.sText))
                     Case Else
                         Return oRtn
                 End Select
             Else
-                Return New objReturn(-3, "")
+                Return New objReturn(enumReturnCode.APILimitReached, "")
             End If
         Else
-            Return New objReturn(-3, "")
+            Return New objReturn(enumReturnCode.APILimitReached, "")
         End If
     End Function
 
@@ -776,7 +776,7 @@ Module modAPI
             dOA_APIReset = doAPI_AF_FromTimeSTAMP(xmlDoc.SelectSingleNode("/hash/reset_time_in_seconds").InnerText)
             Return True
         Catch ex As Exception
-            If oRtn.iCode = -1 Then
+            If oRtn.iCode = enumReturnCode.MaxRetryAchieved Then
                 If iOA_APIRem > 1 Then
                     iOA_APIRem = iOA_APIRem - 1
                 End If
@@ -822,21 +822,21 @@ Module modAPI
             If ex.Status = Net.WebExceptionStatus.Timeout And Not bIsRetry Then
                 For i As Integer = 1 To iSYS_MaxRetry
                     Dim oRetry As objReturn = doAPI_BF_SendHTTPRequest(sFullURL, eHTTPMethod, eHTTPContentType, sOAuthHeader, sPOSTContent, True)
-                    If Not oRetry.iCode = -1 Then
+                    If Not oRetry.iCode = enumReturnCode.MaxRetryAchieved Then
                         Return oRetry
                     End If
                 Next
-                Return New objReturn(-1, String.Empty)
+                Return New objReturn(enumReturnCode.MaxRetryAchieved, String.Empty)
             End If
-            If ex.Status = Net.WebExceptionStatus.Timeout Then Return New objReturn(-1, String.Empty)
+            If ex.Status = Net.WebExceptionStatus.Timeout Then Return New objReturn(enumReturnCode.MaxRetryAchieved, String.Empty)
             If ex.Response IsNot Nothing Then
                 Dim stmErr As IO.Stream = ex.Response.GetResponseStream()
                 If stmErr.CanSeek Then stmErr.Position = 0
-                Return New objReturn(0, New IO.StreamReader(stmErr).ReadToEnd())
+                Return New objReturn(enumReturnCode.FunctionError, New IO.StreamReader(stmErr).ReadToEnd())
             End If
-            Return New objReturn(0, String.Empty)
+            Return New objReturn(enumReturnCode.FunctionError, String.Empty)
         Catch ex As Exception
-            Return New objReturn(-2, ex.Message)
+            Return New objReturn(enumReturnCode.InternalError, ex.Message)
         End Try
     End Function
 
