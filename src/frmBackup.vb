@@ -493,9 +493,9 @@ Public Class frmBackup
                 'Process in-reply-to status data
                 If bShowIRT And (Not String.IsNullOrEmpty(oStatusObj.sIRT_ID)) Then
                     Call doUpdateStatus("正在下载 " & oStatusObj.sID & " 的回复源 " & oStatusObj.sIRT_ID & "...")
-                    Dim ooo = doAPI_LoadSingleStatus(oStatusObj.sIRT_ID)
-                    If TypeOf ooo Is objFFStatus Then
-                        oIRTStatusObj = ooo
+                    Dim oSingleStatus = doAPI_LoadSingleStatus(oStatusObj.sIRT_ID)
+                    If TypeOf oSingleStatus Is objFFStatus Then
+                        oIRTStatusObj = oSingleStatus
                         sTemp.Append(Me.doProcessData_MakeXMLNode_Status("in_reply_to_data", True, oIRTStatusObj, lstTempRelatedUser))
                     End If
                 End If
@@ -503,9 +503,9 @@ Public Class frmBackup
                 'Process repost status data
                 If bShowRP And (Not String.IsNullOrEmpty(oStatusObj.sRP_ID)) And (Not oStatusObj.objRepost Is Nothing) Then
                     Call doUpdateStatus("正在下载 " & oStatusObj.sID & " 的转发源 " & oStatusObj.sRP_ID & "...")
-                    Dim ooo = doAPI_LoadSingleStatus(oStatusObj.sRP_ID)
-                    If TypeOf ooo Is objFFStatus Then
-                        oRPStatusObj = ooo
+                    Dim oSingleStatus = doAPI_LoadSingleStatus(oStatusObj.sRP_ID)
+                    If TypeOf oSingleStatus Is objFFStatus Then
+                        oRPStatusObj = oSingleStatus
                         sTemp.Append(Me.doProcessData_MakeXMLNode_Status("repost_data", True, oRPStatusObj, lstTempRelatedUser))
                     End If
                 End If
@@ -956,7 +956,7 @@ Public Class frmBackup
         Next i
 
         For i As Integer = 1 To iPageCount
-            sOutput.Append(Me.doExportData_MakeHTMLOutput_0102(x, sDataType, sOutputPath))
+            sOutput.Append(Me.doExportData_MakeHTMLOutput_HeadAndUserInfo(x, sDataType, sOutputPath))
 
             For j As Integer = (i - 1) * 100 + 0 To (i - 1) * 100 + 99
                 Dim xN As XmlNode = x.SelectNodes("/data/statuses/status")(j)
@@ -966,7 +966,7 @@ Public Class frmBackup
                     If String.IsNullOrEmpty(xN.SelectSingleNode("content").InnerText) Or Date.Parse(xN.SelectSingleNode("created_at").InnerText).Year = 1970 Then Continue For
                 End If
                 sOutput.Append(doSYS_UnBase64Text("PGRpdiBjbGFzcz0iY29sZmlsbGVyIj48L2Rpdj4NCgkJPGRpdiBjbGFzcz0ic3RhdHVzYm94IHNoYWRvdyI+"))
-                sOutput.Append(Me.doExportData_MakeHTMLOutput_040506(xN, sOutputPath, False))
+                sOutput.Append(Me.doExportData_MakeHTMLOutput_StatusContent(xN, sOutputPath, False))
                 Dim xN_Temp As XmlNode
 
                 xN_Temp = xN.SelectSingleNode("in_reply_to")
@@ -1038,7 +1038,7 @@ Public Class frmBackup
         Next i
 
         For i As Integer = 1 To iPageCount
-            sOutput.Append(Me.doExportData_MakeHTMLOutput_0102(x, sDataType, sOutputPath))
+            sOutput.Append(Me.doExportData_MakeHTMLOutput_HeadAndUserInfo(x, sDataType, sOutputPath))
 
             For j As Integer = (i - 1) * 100 + 0 To (i - 1) * 100 + 99
                 Dim xN As XmlNode = x.SelectNodes("/data/dms/dm")(j)
@@ -1095,28 +1095,28 @@ Public Class frmBackup
         Call Me.doExportData_MakeHTMLOutput_Finishing(sOutputPath)
     End Sub
 
-    Private Function doExportData_MakeHTMLOutput_0102(x As XmlDocument, sDataType As String, sOutputPath As String) As String
+    Private Function doExportData_MakeHTMLOutput_HeadAndUserInfo(x As XmlDocument, sDataType As String, sOutputPath As String) As String
         Dim sTemp As String = String.Empty
         Dim sOutput As New StringBuilder
 
         'HTML head
         sTemp = doSYS_UnBase64Text("PCFET0NUWVBFIGh0bWwgUFVCTElDICItLy9XM0MvL0RURCBYSFRNTCAxLjAgVHJhbnNpdGlvbmFsLy9FTiIgImh0dHA6Ly93d3cudzMub3JnL1RSL3hodG1sMS9EVEQveGh0bWwxLXRyYW5zaXRpb25hbC5kdGQiPg0KPGh0bWwgeG1sbnM9Imh0dHA6Ly93d3cudzMub3JnLzE5OTkveGh0bWwiPg0KPGhlYWQ+DQo8bWV0YSBodHRwLWVxdWl2PSJDb250ZW50LVR5cGUiIGNvbnRlbnQ9InRleHQvaHRtbDsgY2hhcnNldD11dGYtOCIgLz4NCjxsaW5rIHJlbD0ic3R5bGVzaGVldCIgaHJlZj0iY3NzL3N0eWxlLmNzcyIgdHlwZT0idGV4dC9jc3MiIGNoYXJzZXQ9InV0Zi04IiAvPg0KPGxpbmsgcmVsPSJzdHlsZXNoZWV0IiBocmVmPSJjc3MvanF1ZXJ5LmZhbmN5Ym94LmNzcyIgdHlwZT0idGV4dC9jc3MiIGNoYXJzZXQ9InV0Zi04IiAvPg0KPHNjcmlwdCBzcmM9ImpzL2pxdWVyeS0xLjExLjEubWluLmpzIj48L3NjcmlwdD4NCjxzY3JpcHQgc3JjPSJqcy9qcy5qcyI+PC9zY3JpcHQ+DQo8c2NyaXB0IHNyYz0ianMvanF1ZXJ5LmZhbmN5Ym94LnBhY2suanMiPjwvc2NyaXB0Pg0KPHN0eWxlPg0KCWJvZHkge2JhY2tncm91bmQ6eyR1c2VyaW5mb19iZ2NvbG9yfSB1cmwoJ2ltYWdlcy9fYmcuanBnJykgeyR1c2VyaW5mb19pc2JndGlsZWR9IGZpeGVkIHRvcCBsZWZ0OyBjb2xvcjp7JHVzZXJpbmZvX3RleHRjb2xvcn07fQ0KCWEge2NvbG9yOnskdXNlcmluZm9fbGlua2NvbG9yfX0NCjwvc3R5bGU+DQo8dGl0bGU+eyRkYXRhaW5mb190aXRsZX08L3RpdGxlPg0KPC9oZWFkPg==")
 
-        'Session 1: Title
+        'Title
         sTemp = sTemp.Replace("{$datainfo_title}", x.SelectSingleNode("/data/baseuser/profile").Attributes("uname").InnerText & "的饭否" & IIf(sDataType = "status", "消息", IIf(sDataType = "fav", "收藏", "私信")) & "备份")
 
-        'Session 1: Background color
+        'Background color
         sTemp = sTemp.Replace("{$userinfo_bgcolor}", x.SelectSingleNode("/data/baseuser/decoset").Attributes("bg").InnerText)
-        'Session 1: isbgtiled
+        'isbgtiled
         If CBool(x.SelectSingleNode("/data/baseuser/decoset").Attributes("isbgtiled").InnerText) Then
             sTemp = sTemp.Replace("{$userinfo_isbgtiled}", "repeat-x")
         Else
             sTemp = sTemp.Replace("{$userinfo_isbgtiled}", "no-repeat")
         End If
-        'Session 1: text-color / link-color
+        'text-color / link-color
         sTemp = sTemp.Replace("{$userinfo_textcolor}", x.SelectSingleNode("/data/baseuser/decoset").Attributes("text").InnerText)
         sTemp = sTemp.Replace("{$userinfo_linkcolor}", x.SelectSingleNode("/data/baseuser/decoset").Attributes("link").InnerText)
-        'Session 1: background file
+        'background file
         Call doAF_SaveBase64(x.SelectSingleNode("/data/baseuser/decoset").Attributes("bgdata").InnerText, sOutputPath & "images\", "_bg.jpg")
         sOutput.Append(sTemp)
 
@@ -1151,7 +1151,7 @@ Public Class frmBackup
         Return sOutput.ToString
     End Function
 
-    Private Function doExportData_MakeHTMLOutput_040506(xN_Root As XmlNode, sOutputPath As String, bSimpleIRTInfo As Boolean) As String
+    Private Function doExportData_MakeHTMLOutput_StatusContent(xN_Root As XmlNode, sOutputPath As String, bSimpleIRTInfo As Boolean) As String
         Dim sTemp As String
         Dim sOutput As New StringBuilder
 
@@ -1235,7 +1235,7 @@ Public Class frmBackup
         End If
 
         sOutput.Append(sTemp)
-        sOutput.Append(Me.doExportData_MakeHTMLOutput_040506(xN_Root, sOutputPath, True))
+        sOutput.Append(Me.doExportData_MakeHTMLOutput_StatusContent(xN_Root, sOutputPath, True))
         sOutput.Append(doSYS_UnBase64Text("PC9kaXY+PGRpdiBjbGFzcz0iY2xlYXIiPjwvZGl2PjwvZGl2Pg=="))
         Return sOutput.ToString
     End Function

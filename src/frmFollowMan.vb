@@ -930,7 +930,7 @@ Public Class frmFollowMan
         eLastDataType = eArgumentType
 
         Dim lst As ArrayList
-        Dim objObj As New Object
+        Dim objLoaded As New Object
         Dim objData As New objData
         Dim objResult As New objReturn
         Dim objItem As Object
@@ -939,17 +939,17 @@ Public Class frmFollowMan
             Case enumFollowManSourceType.Following, enumFollowManSourceType.Follower, enumFollowManSourceType.BlackList, enumFollowManSourceType.FollowReq
                 Select Case eArgumentType
                     Case enumFollowManSourceType.Following
-                        objObj = doAPI_LoadFollowList(False, iLastDataPage, "")
+                        objLoaded = doAPI_LoadFollowList(False, iLastDataPage, "")
                     Case enumFollowManSourceType.Follower
-                        objObj = doAPI_LoadFollowList(True, iLastDataPage, "")
+                        objLoaded = doAPI_LoadFollowList(True, iLastDataPage, "")
                     Case enumFollowManSourceType.BlackList
-                        objObj = doAPI_LoadBlockedList(iLastDataPage)
+                        objLoaded = doAPI_LoadBlockedList(iLastDataPage)
                     Case enumFollowManSourceType.FollowReq
-                        objObj = doAPI_LoadFollowRequests(iLastDataPage)
+                        objLoaded = doAPI_LoadFollowRequests(iLastDataPage)
                 End Select
 
-                If TypeOf objObj Is objData Then
-                    objData = objObj
+                If TypeOf objLoaded Is objData Then
+                    objData = objLoaded
                     lst = CType(objData.oData, ArrayList)
                     For Each objItem In lst
                         doInsertListView_Data(objItem, eArgumentType)
@@ -959,7 +959,7 @@ Public Class frmFollowMan
                     ' and by -3.
                     e.Result = lst.Count
                 Else
-                    objResult = objObj
+                    objResult = objLoaded
                     ' Code -5 is treated as the end of the data rather than an error, so it
                     ' reports zero rows.
                     If objResult.iCode = enumReturnCode.DataOK Then
@@ -975,17 +975,17 @@ Public Class frmFollowMan
                 Do
                     Select Case eArgumentType
                         Case enumFollowManSourceType.FollowingAll
-                            objObj = doAPI_LoadFollowList(False, iLastDataPage, "")
+                            objLoaded = doAPI_LoadFollowList(False, iLastDataPage, "")
                         Case enumFollowManSourceType.FollowerAll
-                            objObj = doAPI_LoadFollowList(True, iLastDataPage, "")
+                            objLoaded = doAPI_LoadFollowList(True, iLastDataPage, "")
                         Case enumFollowManSourceType.BlackListAll
-                            objObj = doAPI_LoadBlockedList(iLastDataPage)
+                            objLoaded = doAPI_LoadBlockedList(iLastDataPage)
                         Case enumFollowManSourceType.FollowReqAll
-                            objObj = doAPI_LoadFollowRequests(iLastDataPage)
+                            objLoaded = doAPI_LoadFollowRequests(iLastDataPage)
                     End Select
 
-                    If TypeOf objObj Is objData Then
-                        objData = objObj
+                    If TypeOf objLoaded Is objData Then
+                        objData = objLoaded
                         lst = CType(objData.oData, ArrayList)
                         For Each objItem In lst
                             doInsertListView_Data(objItem, eArgumentType)
@@ -997,7 +997,7 @@ Public Class frmFollowMan
                         iLastDataPage += 1
                         doUpdateStatus("正在加载数据... 已加载 " & iCount & " 条，下一页为第 " & iLastDataPage & " 页...")
                     Else
-                        objResult = objObj
+                        objResult = objLoaded
                         ' The loop ends only on a non-data result. A -5 ends it normally with the
                         ' running total; any other code replaces the total with that code.
                         If objResult.iCode = enumReturnCode.DataOK Then

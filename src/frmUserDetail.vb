@@ -17,11 +17,11 @@ Public Class frmUserDetail
         End If
     End Sub
 
-    Private Sub frmFFUserDetail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUserDetail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call doInitializeForm()
     End Sub
 
-    Private Sub frmFFUserDetail_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub frmUserDetail_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Call doSYS_DrawWndBG(Me, e)
     End Sub
 
