@@ -1121,7 +1121,6 @@ Public Class frmBackup
         sOutput.Append(sTemp)
 
         'HTML body containing current user's data
-        sTemp = String.Empty
         sTemp = doSYS_UnBase64Text("PGJvZHk+DQoJPGRpdiBjbGFzcz0iY29udGVudCIgaWQ9ImNvbnRlbnQiPg0KCQk8ZGl2IGNsYXNzPSJ1c2VyaW5mbyBzaGFkb3cgcmFkaXVzX2JvcmRlciIgc3R5bGU9ImJhY2tncm91bmQ6eyR1c2VyaW5mb19zaWRlYmFyX2ZpbGxfY29sb3J9OyBib3JkZXI6MXB4IHNvbGlkIHskdXNlcmluZm9fc2lkZWJhcl9ib3JkZXJfY29sb3J9OyBjb2xvcjp7JHVzZXJpbmZvX3RleHRfY29sb3J9OyI+DQoJCQk8ZGl2IGNsYXNzPSJ1c2VyYXZhdGFyIj48aW1nIHNyYz0iaW1hZ2VzL3skdXNlcmluZm9faWR9LmpwZyIgd2lkdGg9Ijk2IiBoZWlnaHQ9Ijk2IiAvPjwvZGl2Pg0KCQkJPGRpdiBjbGFzcz0idXNlcnN0YXQiPg0KCQkJCTxwPuacrOaWh+S7tuS4uiZuYnNwO3skdXNlcmluZm9fc2NyZWVuX25hbWV9Jm5ic3A75LqOJm5ic3A7eyRkYXRhaW5mb19iYWNrdXB0aW1lfSZuYnNwO+eahOmlreWQpnskZGF0YWluZm9fZGF0YXR5cGV95aSH5Lu9PC9wPg0KCQkJCTxwPuepuumXtElE77yaeyR1c2VyaW5mb19pZH0mbmJzcDsmbmJzcDvms6jlhozml7bpl7TvvJp7JHVzZXJpbmZvX3JlZ3RpbWV9PC9wPg0KCQkJCTxwPuWkh+S7veaXtua2iOaBr+aVsO+8mnskdXNlcmluZm9fc3RhdHVzfeadoSZuYnNwO+aUtuiXj+aVsO+8mnskdXNlcmluZm9fZmF2feadoSZuYnNwO+WFs+azqO+8mnskdXNlcmluZm9fZm995Lq6Jm5ic3A75YWz5rOo6ICF77yaeyR1c2VyaW5mb19mb2VyfeS6ujwvcD4NCgkJCTwvZGl2Pg0KCQk8L2Rpdj4=")
 
         sTemp = sTemp.Replace("{$userinfo_sidebar_fill_color}", x.SelectSingleNode("/data/baseuser/decoset").Attributes("sidefill").InnerText)
@@ -1161,7 +1160,6 @@ Public Class frmBackup
             Dim sPhotoFileName As String
             Dim sBase64Str As String = String.Empty
 
-            sPhotoFileName = String.Empty
             sPhotoFileName = xN.Attributes("url").InnerText.Substring(xN.Attributes("url").InnerText.LastIndexOf("/") + 1)
             If String.IsNullOrEmpty(xN.Attributes("data").InnerText) Then
                 sBase64Str = Me.doAF_DownloadFileAsBase64("消息图片", xN.Attributes("url").InnerText)
@@ -1296,9 +1294,8 @@ Public Class frmBackup
     End Sub
 
     Private Function doAF_ReadResourceImageToBase64(bmpRes As Bitmap) As String
-        Dim objBitmap As Bitmap = bmpRes
         Dim ms As New IO.MemoryStream
-        objBitmap.Save(ms, ImageFormat.Png)
+        bmpRes.Save(ms, ImageFormat.Png)
 
         Dim sTemp As String = Convert.ToBase64String(ms.ToArray)
         ms.Dispose()

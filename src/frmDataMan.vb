@@ -307,7 +307,6 @@ Public Class frmDataMan
                 Dim lvh As ListViewHitTestInfo = .HitTest(e.Location)
                 Dim lvi As ListViewItem = lvh.Item
 
-                Dim sLVIType As String = lvi.SubItems(1).Text
                 Dim sbDispMsg As New System.Text.StringBuilder
                 sbDispMsg.Clear()
 
@@ -420,12 +419,6 @@ Public Class frmDataMan
         End If
         '//    回复
         If chkFilter_IRT.Checked Then
-            Dim sChkContent As String
-            If bTrueForStatusFalseForPM Then
-                sChkContent = lvi.SubItems(3).Text
-            Else
-                sChkContent = lvi.SubItems(3).Text
-            End If
             ' Passes when the item has a reply id, which is column 3 in both layouts.
             If Not String.IsNullOrEmpty(lvi.SubItems(3).Text) Then
                 bPass4 = True

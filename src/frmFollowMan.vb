@@ -26,7 +26,7 @@ Public Class frmFollowMan
         Me.MaximizeBox = False
 
         '（2）设置窗体图标
-        Me.Icon = My.Resources.Resources.ico32
+        Me.Icon = My.Resources.ico32
 
         '（3）设置窗体标题
         Me.Text = doSYS_GenerateWndTitle("关注管理")
@@ -799,7 +799,6 @@ Public Class frmFollowMan
         Dim bStringFilterResult As Boolean = False
         Dim bValueFilterResult As Boolean = False
         Dim bBooleanFilterResult As Boolean = False
-        Dim bFinalResult As Boolean
 
         If chkFilter_String.Checked Then
             ' These index numbers follow the item order of lstFilter_StringType and point at the
@@ -861,8 +860,7 @@ Public Class frmFollowMan
 
         ' The three filters are ANDed, and an unchecked filter always passes. With all three
         ' unchecked every row is kept.
-        bFinalResult = bStringFilterResult And bValueFilterResult And bBooleanFilterResult
-        Return bFinalResult
+        Return bStringFilterResult And bValueFilterResult And bBooleanFilterResult
     End Function
 
     ''' <summary>

@@ -108,7 +108,6 @@ Public Class frmSearch
         With Me.objList
             If .SelectedItems.Count = 1 Then
                 Dim objLVHI As ListViewHitTestInfo = .HitTest(e.Location)
-                Dim objLVI As ListViewItem = objLVHI.Item
 
                 Process.Start("http://fanfou.com/statuses/" & objLVHI.Item.Text)
             End If

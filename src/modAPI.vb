@@ -49,7 +49,7 @@ Module modAPI
                     iCU_StatusFreq = 0
                 Else
                     If dCU_RegDate < Date.Parse("2009-06-08 00:00:00") Then
-                        iCU_StatusFreq = Math.Round(((iCU_Status)) / (iCU_RegPeriod - 505))
+                        iCU_StatusFreq = Math.Round(iCU_Status / (iCU_RegPeriod - 505))
                     Else
                         iCU_StatusFreq = iCU_Status / iCU_RegPeriod
                     End If
@@ -59,7 +59,7 @@ Module modAPI
                 If bCU_Locked Then
                     iTmp = iTmp * 0.75
                 End If
-                iCU_Fanli = Math.Round(((10 * Math.Sqrt(iCU_Foer)) / Math.Log((iCU_RegPeriod + 100))) _
+                iCU_Fanli = Math.Round(((10 * Math.Sqrt(iCU_Foer)) / Math.Log(iCU_RegPeriod + 100)) _
                                    + ((iCU_Foer / 100) + (iCU_RegPeriod / 100)) * iTmp)
 
                 Return New objReturn(1, String.Empty)

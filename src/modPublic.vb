@@ -31,7 +31,7 @@ Public Module modPublic
 			e.Graphics.FillRectangle(bg, New Rectangle(0, 0, w.Width, w.Height))
 		Finally
 			If bg IsNot Nothing Then
-				CType(bg, System.IDisposable).Dispose()
+				bg.Dispose()
 			End If
 		End Try
 	End Sub
