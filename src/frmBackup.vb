@@ -268,7 +268,7 @@ Public Class frmBackup
         Dim iStartID As Integer
         Dim iEndID As Integer
         Dim iDataToProcess As Integer
-        Dim iIDPerPage As Integer
+        Dim iStartPageRemainder As Integer
         Dim iStartIndex As Integer
 
         If Me.optRange_All.Checked Then
@@ -380,8 +380,8 @@ Public Class frmBackup
                     End Select
 
                     If i = iStartPage Then
-                        Math.DivRem(iStartID, 3, iIDPerPage)
-                        Select Case iIDPerPage
+                        Math.DivRem(iStartID, 3, iStartPageRemainder)
+                        Select Case iStartPageRemainder
                             Case Is = 1 : iStartIndex = 0
                             Case Is = 2 : iStartIndex = 20
                             Case Else : iStartIndex = 40
