@@ -190,10 +190,10 @@ Public Class frmUserDetail
             ' image is used.
             ms = New IO.MemoryStream(bDat)
             imgAvatar.Invoke(Sub() imgAvatar.Image = Image.FromStream(ms))
-            WC.Dispose()
         Catch
-            If WC IsNot Nothing Then WC.Dispose()
             imgAvatar.Invoke(Sub() imgAvatar.Image = My.Resources.no_avatar)
+        Finally
+            If WC IsNot Nothing Then WC.Dispose()
         End Try
     End Sub
 End Class
